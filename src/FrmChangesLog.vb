@@ -1,0 +1,3 @@
+Public Class FrmChangesLog
+
+End Class
