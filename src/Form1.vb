@@ -171,7 +171,7 @@ Public Class Form1
             FrmDProgrs.ProgBar1.Value = 0
             FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
             FrmDProgrs.StrSender = "main"
-            FrmDProgrs.Show()
+            FrmDProgrs.Invoke(New MethodInvoker(AddressOf FrmDProgrs.Show)) 'Shown by the thread that owns it
             SrcFil = New FileStream(StrFilePath, FileMode.Open, FileAccess.Read)
             Dim PassCounter As Integer = 0
             TmpByt = New FileStream(StrSavePath, FileMode.Append)
@@ -339,7 +339,7 @@ Public Class Form1
             FrmDProgrs.LblFile.Text = "Decrypt File: " & StrFilePath
             FrmDProgrs.LblSaveTo.Text = "SaveTo: " & StrSavePath
             FrmDProgrs.StrSender = "main"
-            FrmDProgrs.Show()
+            FrmDProgrs.Invoke(New MethodInvoker(AddressOf FrmDProgrs.Show)) 'Shown by the thread that owns it
             SrcFil = New FileStream(StrFilePath, FileMode.Open, FileAccess.Read) 'Open the encrypted file
             Dim PassCounter As Integer = 0
             Dim MsgCount As Long = SrcFil.ReadByte  'This is number of bytes containing message 'Byte 1
@@ -746,7 +746,7 @@ Public Class Form1
             FrmDProgrs.ProgBar1.Value = 0
             FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
             FrmDProgrs.StrSender = "main"
-            FrmDProgrs.Show()
+            FrmDProgrs.Invoke(New MethodInvoker(AddressOf FrmDProgrs.Show)) 'Shown by the thread that owns it
             Dim PassCounter As Integer = 0
             TmpByt = New FileStream(StrSavePath, FileMode.Append)
             Dim Rndm As New Random()
@@ -769,9 +769,10 @@ Public Class Form1
             'Encrypting and storing the folder creation time and Attributes
             'Creating the header for the folder: <FolderPath~FolderCreationTime~FolderAttributes|SubFolderPath-1~CreationTime-1~Attributes-1|
             'Will have some issues in Large folders, which have more than 18 digits count for total files size
+            'The header always separates paths with "\", whatever the file system returns
             Head &= "<" & StrFolPath.Remove(0, HeadLen) & "~" & FileIO.FileSystem.GetFileInfo(StrFolPath).CreationTimeUtc & "~" & CType(FileIO.FileSystem.GetFileInfo(StrFolPath).Attributes, Integer) & "|"
             For Each Fl As String In FileIO.FileSystem.GetDirectories(StrFolPath, FileIO.SearchOption.SearchAllSubDirectories)
-                Head &= Fl.Remove(0, HeadLen) & "~" & FileIO.FileSystem.GetDirectoryInfo(Fl).CreationTimeUtc & "~" & CType(FileIO.FileSystem.GetDirectoryInfo(Fl).Attributes, Integer) & "|"
+                Head &= Fl.Remove(0, HeadLen).Replace(Path.DirectorySeparatorChar, "\"c) & "~" & FileIO.FileSystem.GetDirectoryInfo(Fl).CreationTimeUtc & "~" & CType(FileIO.FileSystem.GetDirectoryInfo(Fl).Attributes, Integer) & "|"
             Next
             'Calculating and storing the folder Length/Size at a Temp location, then adding them to the folder size and then writing to the encrypted file
             IntFolderSize += TmpByt.Length + 10
@@ -783,7 +784,7 @@ Public Class Form1
                 SrcFil = New FileStream(Fl, FileMode.Open, FileAccess.Read, FileShare.Read)
                 Dim LenStr As Long = TmpByt.Length + SrcFil.Length - 1
                 With FileIO.FileSystem.GetFileInfo(Fl)
-                    Head &= Fl.Remove(0, HeadLen) & "!" & TmpByt.Length & "~" & LenStr & "~" & .CreationTimeUtc & "~" & .LastWriteTimeUtc & "~" & CType(.Attributes, Integer) & "|"
+                    Head &= Fl.Remove(0, HeadLen).Replace(Path.DirectorySeparatorChar, "\"c) & "!" & TmpByt.Length & "~" & LenStr & "~" & .CreationTimeUtc & "~" & .LastWriteTimeUtc & "~" & CType(.Attributes, Integer) & "|"
                 End With
                 For SrcLng = 0 To SrcFil.Length - 1
                     Byt = CType(SrcFil.ReadByte, Byte)

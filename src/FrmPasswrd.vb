@@ -1,6 +1,10 @@
 Public Class FrmPasswrd
     Private BlnDecrypting As Boolean = False
-    Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click
+    ''' <summary>
+    ''' Run from FormClosing when the dialog closes with OK, not from BtnOK's Click: Mono closes a
+    ''' modal form as soon as BtnOK sets its DialogResult, before the Click handlers run.
+    ''' </summary>
+    Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' Both boxes empty is refused here. If only one is empty, the mismatch branch below
             ' catches it.
@@ -26,11 +30,16 @@ Public Class FrmPasswrd
 
     ''' <summary>
     ''' Setting Checked to False raises ChkAddExt_CheckedChanged when the box was ticked, which
-    ''' strips ".snkef" from LblSaveTo. BtnOK has already copied BlnExt to Form1 by then.
+    ''' strips ".snkef" from LblSaveTo. BtnOK_Click has already copied BlnExt to Form1 by then.
+    ''' A refused password sets DialogResult back to None, which keeps the dialog open.
     ''' </summary>
     Private Sub FrmPasswrd_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult = Windows.Forms.DialogResult.OK Then
+            BtnOK_Click(sender, e)
+            e.Cancel = (DialogResult = Windows.Forms.DialogResult.None)
+        End If
         'Reset the Checkbox for Managenet Interface
-        ChkAddExt.Checked = False
+        If Not e.Cancel Then ChkAddExt.Checked = False
     End Sub
     Private Sub FrmPasswrd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then Me.Close()
