@@ -1,0 +1,99 @@
+Imports System.IO
+Imports SimpleFileEncryption
+
+Public Class EncryptionTests
+    Private Shared Function Main() As Form1
+        Return Global.SimpleFileEncryption.My.MyProject.Forms.Form1
+    End Function
+
+    ''' <summary>Runs the program with a command line until its main window closes.</summary>
+    Friend Shared Sub RunCommandLine(ParamArray args As String())
+        RunSta(Sub()
+                   Dim frm As Form1 = Main()
+                   frm.Show()
+                   WaitUntil(Function() frm.IsDisposed)
+               End Sub, args)
+    End Sub
+
+    Friend Shared Function EncryptedFile(dir As String, content As Byte(), pass As String, hint As String) As String
+        Dim src As String = Path.Combine(dir, "a.bin")
+        File.WriteAllBytes(src, content)
+        Password(pass, hint:=hint)
+        RunCommandLine("/enc", src, "/ext")
+        Return src & ".snkef"
+    End Function
+
+    <Fact>
+    Public Sub EncryptFileFromCommandLineStoresTheHint()
+        Dim dir As String = NewFolder()
+        Dim content As Byte() = Enumerable.Range(0, 256).Select(Function(i) CByte(i)).ToArray()
+        Dim enc As String = EncryptedFile(dir, content, "pw12", "my hint")
+        Dim bytes As Byte() = File.ReadAllBytes(enc)
+        Assert.Equal(2 + bytes(1) + "my hint".Length + 256, bytes.Length)
+        Assert.NotEqual(content, bytes.Skip(bytes.Length - 256).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub DecryptFileFromCommandLineShowsHintAndRestoresBytes()
+        Dim dir As String = NewFolder()
+        Dim content As Byte() = Enumerable.Range(0, 1000).Select(Function(i) CByte((i * 7) Mod 256)).ToArray()
+        Dim enc As String = EncryptedFile(dir, content, "pw12", "my hint")
+        Dim hint As String = Nothing
+        Answer(Of FrmPasswrd)(Sub(f)
+                                  hint = f.TxtBxMsg.Text
+                                  f.TxtBxPass.Text = "pw12"
+                                  f.BtnOK.PerformClick()
+                              End Sub)
+        RunCommandLine("/dec", enc, "/ext")
+        Assert.Equal("my hint", hint)
+        Assert.Equal(content, File.ReadAllBytes(Path.Combine(dir, "(Decrypted 0) a.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub RefusedPasswordKeepsTheDialogOpen()
+        Dim dir As String = NewFolder()
+        Password("", "")
+        Msg("Password Must be at least one Character long")
+        Password("pw12", "pw13")
+        Msg("Password Not Match")
+        Dim enc As String = EncryptedFile(dir, New Byte() {1, 2, 3}, "pw12", "")
+        Assert.True(File.Exists(enc))
+        Assert.Equal(2, Messages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub EncryptFolderButtonWritesBackslashHeader()
+        Dim dir As String = NewFolder()
+        Dim fol As String = Path.Combine(dir, "fol")
+        Directory.CreateDirectory(Path.Combine(fol, "sub"))
+        File.WriteAllText(Path.Combine(fol, "x.txt"), "x")
+        File.WriteAllText(Path.Combine(fol, "sub", "y.txt"), "yy")
+        RunSta(Sub()
+                   Dim frm As Form1 = Main()
+                   frm.Show()
+                   frm.FolDlgEncFol.SelectedPath = fol
+                   PickFolder()
+                   PickFile(Path.Combine(dir, "fol.snked"))
+                   Password("pw12")
+                   frm.BtnEncFol.PerformClick()
+                   WaitForSteps()
+                   Dim progress As FrmProgrs = DirectCast(GetField(frm, "FrmDProgrs"), FrmProgrs)
+                   WaitUntil(Function() progress.BoolAllowExit)
+                   Assert.Equal("Encryption Done..!", progress.LblWait.Text)
+               End Sub)
+        Dim header As String = ArchiveHeader(Path.Combine(dir, "fol.snked"), "pw12")
+        Assert.Contains("fol\sub~", header)
+        Assert.Contains("fol\sub\y.txt!", header)
+    End Sub
+
+    ''' <summary>Decodes the folder header at the end of an archive (the archive format's own rule).</summary>
+    Friend Shared Function ArchiveHeader(archive As String, pass As String) As String
+        Dim bytes As Byte() = File.ReadAllBytes(archive)
+        Dim key As Integer = bytes(1)
+        Dim text As New Text.StringBuilder
+        For i As Integer = bytes(0) + 1 To bytes.Length - 1
+            text.Append(ChrW((bytes(i) - AscW(pass((i - bytes(0) - 1) Mod pass.Length)) - key + 512) Mod 256))
+        Next
+        Return text.ToString().Substring(text.ToString().LastIndexOf("<"c))
+    End Function
+End Class
