@@ -1,14 +1,46 @@
 Imports SimpleFileEncryption
 
 Public Class MainWindowTests
+    Private Shared Function Main() As Form1
+        Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
+        frm.Show()
+        WaitUntil(Function() frm.Visible)
+        Return frm
+    End Function
+
     <Fact>
     Public Sub MainWindowLoadsWithNoArguments()
         RunSta(Sub()
-                   Dim main As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
-                   main.Show()
-                   WaitUntil(Function() main.Visible)
-                   Assert.Equal("Simple File Encryption", main.Text)
-                   Assert.True(main.BtnEnc.Visible)
+                   Dim frm As Form1 = Main()
+                   Assert.Equal("Simple File Encryption", frm.Text)
+                   Assert.True(frm.BtnEnc.Visible)
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HelpShowsTheHelpText()
+        RunSta(Sub()
+                   Main().BtnHelp.PerformClick()
+                   Dim help As FrmHelp = Global.SimpleFileEncryption.My.MyProject.Forms.FrmHelp
+                   WaitUntil(Function() help.Visible)
+                   Assert.Contains("Simple File Encryption Help", help.RichTextBox1.Text)
+                   Assert.Contains("/opnfol FILE", help.RichTextBox1.Text)
+                   Assert.DoesNotContain("\par", help.RichTextBox1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsProductAndVersion()
+        Dim product As String = Nothing, version As String = Nothing
+        RunSta(Sub()
+                   Answer(Of AboutBox1)(Sub(f)
+                                            product = f.LabelProductName.Text
+                                            version = f.LabelVersion.Text
+                                            f.OKButton.PerformClick()
+                                        End Sub)
+                   Main().BtnAbout.PerformClick()
+               End Sub)
+        Assert.Equal("Simple File Encryption", product)
+        Assert.Equal("Version 1.0.0.0", version)
     End Sub
 End Class
