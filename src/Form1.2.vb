@@ -232,6 +232,73 @@ Partial Public Class FrmFileBrowser
         LblPicBxHelp.Visible = False
     End Sub
 
+    Private Sub FrmFileBrowser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            AddImageList()
+            TreeView1.ContextMenu = ConMenuFiles
+            ListView1.ContextMenu = ConMenuFiles
+            LstViewSearch.ContextMenu = ConMenuFiles
+            CombBoxView.SelectedItem = StrLastCombView
+        Catch ex As Exception
+            MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Load File Browser")
+        End Try
+    End Sub
+
+    Private Sub CombBoxView_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CombBoxView.SelectedIndexChanged
+        Try
+            ' Only the chosen view's control and its count label are shown. The five list views are
+            ' ListView1 in that View, loaded for the selected folder.
+            TreeView1.Visible = (CombBoxView.SelectedItem = "TreeView")
+            LblNumTotFilsTV.Visible = TreeView1.Visible
+            LstViewSearch.Visible = (CombBoxView.SelectedItem = "Search")
+            LblNumSelFilsLVSrch.Visible = LstViewSearch.Visible
+            ListView1.Visible = Not (TreeView1.Visible Or LstViewSearch.Visible)
+            LblNumSelFilsLV.Visible = ListView1.Visible
+            If ListView1.Visible Then
+                Select Case CombBoxView.SelectedItem.ToString
+                    Case "Large Icon" : ListView1.View = View.LargeIcon
+                    Case "Details" : ListView1.View = View.Details
+                    Case "Small Icon" : ListView1.View = View.SmallIcon
+                    Case "List" : ListView1.View = View.List
+                    Case "Tile" : ListView1.View = View.Tile
+                End Select
+                If TrNodeSel IsNot Nothing Then SubLoadInView()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Change View")
+        End Try
+    End Sub
+
+    Private Sub FrmFileBrowser_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.Escape Then Me.Close()
+    End Sub
+
+    Private Sub FrmFileBrowser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Try
+            ' Unsaved changes are asked about as in SubRefresh: Yes saves and stays, No closes,
+            ' Cancel stays.
+            If BlnChanges Then
+                Dim Ans As MsgBoxResult = MsgBox("Changes made in file, Do you want to save them?", MsgBoxStyle.YesNoCancel)
+                If Ans = MsgBoxResult.Yes Then BtnSave.PerformClick()
+                If Ans <> MsgBoxResult.No Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
+            End If
+            Try
+                SrcFil.Close()
+            Catch ex As Exception
+            End Try
+            If BlnExitOnClose Then
+                Form1.Close()
+            Else
+                Form1.Show()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Close File Browser")
+        End Try
+    End Sub
+
 #Region "Context Menu Event Handlers"
 
     Private Sub MenuItmAddFil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItmAddFil.Click

@@ -176,7 +176,7 @@ Public Class Form1
             Dim PassCounter As Integer = 0
             TmpByt = New FileStream(StrSavePath, FileMode.Append)
             Dim Rndm As New Random()
-            Dim RndmNo As Integer = Rndm.Next(0, 254)
+            Dim RndmNo As Integer = Rndm.Next(0, 254 - StrMsg.Length) 'Byte 1 below must stay within 255
             TmpByt.WriteByte(CType(RndmNo + StrMsg.Length + 1, Byte)) 'Byte 1
             TmpByt.WriteByte(CType(RndmNo, Byte)) 'Byte 2
             For Counter As Integer = 1 To RndmNo
@@ -750,7 +750,7 @@ Public Class Form1
             Dim PassCounter As Integer = 0
             TmpByt = New FileStream(StrSavePath, FileMode.Append)
             Dim Rndm As New Random()
-            Dim RndmNo As Integer = Rndm.Next(0, 254)
+            Dim RndmNo As Integer = Rndm.Next(0, 254 - StrMsg.Length) 'Byte 1 below must stay within 255
             TmpByt.WriteByte(CType(RndmNo + StrMsg.Length + 1, Byte)) 'Byte 1
             TmpByt.WriteByte(CType(RndmNo, Byte)) 'Byte 2
             For Counter As Integer = 1 To RndmNo

@@ -175,10 +175,10 @@ Partial Public Class FrmFileBrowser
         End Try
     End Sub
 
-    Private Sub LstViewSearch_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LstViewSearch.ColumnClick
+    Private Sub LstViewSearch_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LstViewSearch.ColumnClick, ListView1.ColumnClick
         Try
             IntSortColumn = e.Column
-            SubSortListViewColmn(LstViewSearch)
+            SubSortListViewColmn(sender)
         Catch ex As Exception
             MsgBox(ex.Message + vbNewLine + vbNewLine + "Error: Listview Search Column Click")
         End Try
@@ -296,7 +296,7 @@ Partial Public Class FrmFileBrowser
         End Try
     End Sub
 
-    Private Sub LstViewSearch_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles LstViewSearch.ItemDrag
+    Private Sub LstViewSearch_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles LstViewSearch.ItemDrag, ListView1.ItemDrag
         Try
             ' The drop tree is shown as a 15 pixel strip as tall as ListView1 while the timer
             ' runs.
@@ -305,7 +305,7 @@ Partial Public Class FrmFileBrowser
             TmrTrVDropExpand.Start()
 
             Dim DrgAlPros As New ArrayList
-            DrgAlPros.AddRange(LstViewSearch.SelectedItems)
+            DrgAlPros.AddRange(CType(sender, ListView).SelectedItems)
 
             ' Items are dragged as an in-process ArrayList of ListViewItems, not as a file list.
             ' Only handlers that read that type can use them. DoDragDrop returns when the drag
@@ -317,10 +317,10 @@ Partial Public Class FrmFileBrowser
     End Sub
 
 
-    Private Sub LstViewSearch_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles LstViewSearch.ItemSelectionChanged
+    Private Sub LstViewSearch_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles LstViewSearch.ItemSelectionChanged, ListView1.ItemSelectionChanged
         Try
             ' Tells the timer handler which list to preview from.
-            LstViewToChk = LstViewSearch
+            LstViewToChk = sender
             ' Restarting the timer on every change means the preview waits until selection has
             ' settled. This event fires once per item, for example for every item on Ctrl+A.
             TmrListViewItmSel.Stop()

@@ -6,9 +6,12 @@ Partial Public Class FrmFileBrowser
     Sub GetPreview()
         Try
             SyncLock SrcFil
+                'The controls are shown by the thread that owns them (Mono hangs otherwise)
+                Invoke(New MethodInvoker(Sub()
                 PicBxPreview.SizeMode = PictureBoxSizeMode.CenterImage
                 PicBxPreview.Visible = True
                 PicBxPreview.Image = BmpLoading
+                                         End Sub))
 
                 SrcFil.Position = StrPreviewTag.Split("~")(0)
                 Dim IntPasCnt As Integer = 0
@@ -39,6 +42,7 @@ Partial Public Class FrmFileBrowser
                     End If
                 Next
 
+                Invoke(New MethodInvoker(Sub()
                 If StrPreviewType.Contains("image") Then
                     Try
                         RchTxtBxPreview.Visible = False
@@ -86,15 +90,18 @@ Partial Public Class FrmFileBrowser
                         RchTxtBxPreview.Visible = False
                     End If
                 End If
+                                         End Sub))
             End SyncLock
             BlnStopPreview = False
         Catch ex As Exception
+            Invoke(New MethodInvoker(Sub()
             PicBxPreview.SizeMode = PictureBoxSizeMode.Zoom
             PicBxPreview.Image = PicBxPreview.ErrorImage
             PicBxPreview.Image = Nothing
             PicBxPreview.Visible = True
             RchTxtBxPreview.Text = Nothing
             RchTxtBxPreview.Visible = False
+                                     End Sub))
             BlnStopPreview = False
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Getting Preview")
         End Try

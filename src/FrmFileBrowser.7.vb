@@ -278,7 +278,7 @@ FinishSearch:
                 Process.Start(StrExtrFilePath & "\" & TrNod.Text)
                 StrExtrFilePath = ""
                 FrmDProgrs.BoolAllowExit = True
-                FrmDProgrs.Close()
+                FrmDProgrs.Invoke(New MethodInvoker(AddressOf FrmDProgrs.Close)) 'Closed by the thread that owns it
             End If
             BlnShowProgress = False
             BlnCancel = False

@@ -41,7 +41,7 @@ Partial Public Class FrmFileBrowser
                                 DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FILVar.Length & " | Date Created: " & FILVar.CreationTime)
                                 DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & vbCrLf & "# File Extracting: " & NodFirstchildNode.FullPath)
                                 Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(NodFirstchildNode.Tag.ToString.Split("~"c)(1)) - CDbl(NodFirstchildNode.Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & NodFirstchildNode.Tag.Split("~")(2)) : Catch ex As Exception : End Try
-                                StrExtrFileDlg = DlgFileOverwrite.FnResult
+                                StrExtrFileDlg = Invoke(New Func(Of String)(AddressOf DlgFileOverwrite.FnResult)) 'Shown by the thread that owns the browser
                             End If
 
                             If StrExtrFileDlg = "overwrite" Or StrExtrFileDlg = "overwriteall" Then
@@ -106,7 +106,7 @@ Partial Public Class FrmFileBrowser
                         DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FILVar.Length & " | Date Created: " & FILVar.CreationTime)
                         DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & vbCrLf & "# File Extracting: " & TrNodeToExtr.FullPath)
                         Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(TrNodeToExtr.Tag.ToString.Split("~"c)(1)) - CDbl(TrNodeToExtr.Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & TrNodeToExtr.Tag.Split("~")(2)) : Catch ex As Exception : End Try
-                        StrExtrFileDlg = DlgFileOverwrite.FnResult
+                        StrExtrFileDlg = Invoke(New Func(Of String)(AddressOf DlgFileOverwrite.FnResult)) 'Shown by the thread that owns the browser
                     End If
 
                     If StrExtrFileDlg = "overwrite" Or StrExtrFileDlg = "overwriteall" Then

@@ -2,14 +2,10 @@ Imports System.IO
 Imports SimpleFileEncryption
 
 Public Class EncryptionTests
-    Private Shared Function Main() As Form1
-        Return Global.SimpleFileEncryption.My.MyProject.Forms.Form1
-    End Function
-
     ''' <summary>Runs the program with a command line until its main window closes.</summary>
     Friend Shared Sub RunCommandLine(ParamArray args As String())
         RunSta(Sub()
-                   Dim frm As Form1 = Main()
+                   Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
                    frm.Show()
                    WaitUntil(Function() frm.IsDisposed)
                End Sub, args)
@@ -63,25 +59,8 @@ Public Class EncryptionTests
 
     <Fact>
     Public Sub EncryptFolderButtonWritesBackslashHeader()
-        Dim dir As String = NewFolder()
-        Dim fol As String = Path.Combine(dir, "fol")
-        Directory.CreateDirectory(Path.Combine(fol, "sub"))
-        File.WriteAllText(Path.Combine(fol, "x.txt"), "x")
-        File.WriteAllText(Path.Combine(fol, "sub", "y.txt"), "yy")
-        RunSta(Sub()
-                   Dim frm As Form1 = Main()
-                   frm.Show()
-                   frm.FolDlgEncFol.SelectedPath = fol
-                   PickFolder()
-                   PickFile(Path.Combine(dir, "fol.snked"))
-                   Password("pw12")
-                   frm.BtnEncFol.PerformClick()
-                   WaitForSteps()
-                   Dim progress As FrmProgrs = DirectCast(GetField(frm, "FrmDProgrs"), FrmProgrs)
-                   WaitUntil(Function() progress.BoolAllowExit)
-                   Assert.Equal("Encryption Done..!", progress.LblWait.Text)
-               End Sub)
-        Dim header As String = ArchiveHeader(Path.Combine(dir, "fol.snked"), "pw12")
+        Dim fol As String = SampleFolder(NewFolder())
+        Dim header As String = ArchiveHeader(EncryptFolder(fol, "pw12"), "pw12")
         Assert.Contains("fol\sub~", header)
         Assert.Contains("fol\sub\y.txt!", header)
     End Sub

@@ -19,6 +19,7 @@ Friend Module Ui
     Private LastActed As Form
     Private SeenOther As Boolean = True
     Private Poller As Timer
+    Private Stale As Form() = {}
     ''' <summary>Every message box text that a step answered, in order.</summary>
     Public ReadOnly Messages As New List(Of String)
 
@@ -29,7 +30,7 @@ Friend Module Ui
     Sub RunSta(body As Action, ParamArray args As String())
         Dim failure As Exception = Nothing
         SyncLock Steps
-            Messages.Clear() : LastActed = Nothing : SeenOther = True
+            Messages.Clear() : LastActed = Nothing : SeenOther = True : Stale = OpenForms()
         End SyncLock
         Dim thr As New Thread(Sub()
                                   Try
@@ -39,6 +40,7 @@ Friend Module Ui
                                       failure = ex
                                   Finally
                                       For Each frm As Form In OpenForms()
+                                          If TypeOf frm Is Global.SimpleFileEncryption.FrmProgrs Then DirectCast(frm, Global.SimpleFileEncryption.FrmProgrs).BoolAllowExit = True
                                           If Not frm.InvokeRequired Then frm.Dispose()
                                       Next
                                   End Try
@@ -78,14 +80,14 @@ Friend Module Ui
     End Function
 
     Private Function TopForm() As Form
-        Return OpenForms().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed)
+        Return OpenForms().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed AndAlso Not Stale.Contains(f))
     End Function
 
     Private Function Describe() As String
         Return String.Join(", ", OpenForms().Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name & " '" & TextOf(f) & "'"))
     End Function
 
-    Private Function StepsLeft() As String
+    Function StepsLeft() As String
         SyncLock Steps
             Return String.Join(", ", Steps.Select(Function(s) s.Name))
         End SyncLock
@@ -103,7 +105,11 @@ Friend Module Ui
                 Steps.RemoveAt(0)
                 LastActed = top : SeenOther = False
                 If IsMessageBox(top) Then Messages.Add(TextOf(top))
-                top.BeginInvoke(New MethodInvoker(Sub() nextStep.Act(top)))
+                top.BeginInvoke(New MethodInvoker(Sub()
+                                                      ' A dialog shown again (the same instance) counts as new once it was hidden
+                                                      AddHandler top.VisibleChanged, Sub() If Not top.Visible Then SeenOther = True
+                                                      nextStep.Act(top)
+                                                  End Sub))
             End SyncLock
         Catch
         End Try
@@ -168,6 +174,12 @@ Friend Module Ui
             t = t.BaseType
         Loop
         t.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).SetValue(obj, value)
+    End Sub
+
+    ''' <summary>Pumps messages for a while, so that timers and other threads can run.</summary>
+    Sub Pause(milliseconds As Integer)
+        Dim until As Date = Now.AddMilliseconds(milliseconds)
+        WaitUntil(Function() Now > until)
     End Sub
 
     ''' <summary>Calls a private method of the program's object.</summary>

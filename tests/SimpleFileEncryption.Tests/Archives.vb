@@ -1,0 +1,72 @@
+Imports System.IO
+Imports SimpleFileEncryption
+
+''' <summary>Makes test folders and encrypts them with the program's own Encrypt Folder button.</summary>
+Friend Module Archives
+    Function Main() As Form1
+        Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
+        frm.Show()
+        WaitUntil(Function() frm.Visible)
+        Return frm
+    End Function
+
+    Function Browser() As FrmFileBrowser
+        Return Global.SimpleFileEncryption.My.MyProject.Forms.FrmFileBrowser
+    End Function
+
+    ''' <summary>fol\ with a.txt, p.png (3 x 2), r.rtf and sub\y.txt.</summary>
+    Function SampleFolder(dir As String) As String
+        Dim fol As String = Path.Combine(dir, "fol")
+        Directory.CreateDirectory(Path.Combine(fol, "sub"))
+        File.WriteAllText(Path.Combine(fol, "a.txt"), "alpha text")
+        Using bmp As New Drawing.Bitmap(3, 2)
+            bmp.Save(Path.Combine(fol, "p.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        File.WriteAllText(Path.Combine(fol, "r.rtf"), "{\rtf1\ansi rich words\par}")
+        File.WriteAllText(Path.Combine(fol, "sub", "y.txt"), "why")
+        Return fol
+    End Function
+
+    ''' <summary>Encrypts the folder into fol.snked beside it through the Encrypt Folder button.</summary>
+    Function EncryptFolder(fol As String, pass As String) As String
+        Dim archive As String = fol & ".snked"
+        RunSta(Sub()
+                   Dim frm As Form1 = Main()
+                   frm.FolDlgEncFol.SelectedPath = fol
+                   PickFolder()
+                   PickFile(archive)
+                   Password(pass)
+                   frm.BtnEncFol.PerformClick()
+                   WaitForSteps()
+                   WaitUntil(Function() frm.ThrEncFol IsNot Nothing AndAlso Not frm.ThrEncFol.IsAlive)
+               End Sub)
+        Return archive
+    End Function
+
+    ''' <summary>Opens the archive with Decrypt Folder and waits for the browser.</summary>
+    Function OpenArchive(archive As String, pass As String) As FrmFileBrowser
+        Dim frm As Form1 = Main()
+        PickFile(archive)
+        Password(pass)
+        frm.BtnDecFol.PerformClick()
+        WaitUntil(Function() Browser().Visible)
+        Return Browser()
+    End Function
+
+    ''' <summary>Waits for the browser's work to end, then closes its progress window as a user would.</summary>
+    Sub CloseProgress(browser As FrmFileBrowser)
+        Dim progress As FrmProgrs = DirectCast(GetField(browser, "FrmDProgrs"), FrmProgrs)
+        WaitUntil(Function() progress.BoolAllowExit)
+        If progress.Visible Then progress.Close()
+        WaitUntil(Function() browser.Enabled)
+    End Sub
+
+    ''' <summary>The node at a path below the root, such as "fol\sub".</summary>
+    Function NodeAt(browser As FrmFileBrowser, path As String) As TreeNode
+        Dim node As TreeNode = browser.TreeView1.Nodes(0)
+        For Each part As String In path.Split("\"c)
+            node = node.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
+        Next
+        Return node
+    End Function
+End Module
