@@ -229,13 +229,13 @@ Partial Public Class FrmFileBrowser
         End Try
     End Sub
 
-    Private Sub LstViewSearch_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LstViewSearch.DragEnter
+    Private Sub LstViewSearch_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LstViewSearch.DragEnter, ListView1.DragEnter
         Try
             ' An effect is set only for file-list data, so other drags dropped here do not reach
             ' DragDrop.
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 e.Effect = DragDropEffects.All
-                LstViewSearch.Focus()
+                CType(sender, ListView).Focus()
             End If
         Catch ex As Exception
             MsgBox(ex.Message + vbNewLine + vbNewLine + "Error: Listview Search Drag Enter")
@@ -243,14 +243,15 @@ Partial Public Class FrmFileBrowser
     End Sub
 
 
-    Private Sub LstViewSearch_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LstViewSearch.DragOver
+    Private Sub LstViewSearch_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LstViewSearch.DragOver, ListView1.DragOver
         Dim clientPoint As Point
         Dim PntMNodAtLoc As ListViewItem
+        Dim LstViewOver As ListView = sender 'The search list or ListView1
         Try
             'Point Location of Veiw
-            clientPoint = LstViewSearch.PointToClient(New Point(e.X, e.Y))
+            clientPoint = LstViewOver.PointToClient(New Point(e.X, e.Y))
             'Retriving item at point location
-            PntMNodAtLoc = LstViewSearch.GetItemAt(clientPoint.X, clientPoint.Y)
+            PntMNodAtLoc = LstViewOver.GetItemAt(clientPoint.X, clientPoint.Y)
             'Checking if Item exists at with Y point location
             If PntMNodAtLoc IsNot Nothing Then
                 If LastDropItm Is Nothing Then 'Checking if Items point is changing
@@ -259,8 +260,8 @@ Partial Public Class FrmFileBrowser
                 Else
                     ' DragOver fires again and again while the cursor moves. The selection is
                     ' reset only when the item under the cursor changes, not on every event.
-                    If Not LastDropItm.Equals(LstViewSearch.GetItemAt(clientPoint.X, clientPoint.Y)) Then
-                        LstViewSearch.SelectedIndices.Clear()
+                    If Not LastDropItm.Equals(LstViewOver.GetItemAt(clientPoint.X, clientPoint.Y)) Then
+                        LstViewOver.SelectedIndices.Clear()
                         PntMNodAtLoc.Selected = True
                         LastDropItm = PntMNodAtLoc
                     End If
@@ -268,8 +269,8 @@ Partial Public Class FrmFileBrowser
             Else 'Deselecting last drop target if point is nothing
                 ' Over empty space the highlight is removed, so a drop there finds no target
                 ' folder.
-                If LstViewSearch.SelectedItems.Count > 0 Then
-                    LstViewSearch.SelectedIndices.Clear()
+                If LstViewOver.SelectedItems.Count > 0 Then
+                    LstViewOver.SelectedIndices.Clear()
                     LastDropItm = Nothing
                 End If
             End If

@@ -39,7 +39,8 @@ Partial Public Class FrmFileBrowser
                             StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "!" & DestFile.Length & "~" & DestFile.Length + LongLenNewFil & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(2) & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(3) & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(4) & "|"
                             SrcFil.Position = TrNodeStampFiles.Tag.ToString.Split("~"c)(0)
                             For loopa = 0 To LongLenNewFil
-                                DestFile.WriteByte(SrcFil.ReadByte)
+                                'The key of a byte follows its position after the message, so a moved byte is keyed again
+                                DestFile.WriteByte((SrcFil.ReadByte - Asc(StrPasswrd.Chars((SrcFil.Position - MsgLstChr - 2) Mod StrPasswrd.Length)) + Asc(StrPasswrd.Chars((DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length)) + 256) Mod 256)
                                 If BlnShowProgress Then
                                     BlnShowProgress = False
                                     FrmDProgrs.ProgBarFile.Value = loopa * 100 \ LongLenNewFil
@@ -56,6 +57,7 @@ Partial Public Class FrmFileBrowser
                                 Dim SrcFilless As FileStream = New FileStream(TrNodeStampFiles.Tag, FileMode.Open, FileAccess.Read)
                                 SrcFilless.Position = 0
                                 Dim setdt As Byte
+                                IntCounterPasswrd = (DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length 'Keyed by position, as SubEncrFol does
                                 For loopa = 0 To FilInfo.Length - 1
                                     setdt = SrcFilless.ReadByte
                                     If setdt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK > 255 Then
@@ -109,7 +111,7 @@ LoopEndPart:        BlnShowProgress = False
                     End If
                 Next
                 StrBegStamp &= ">" & DestFile.Length
-                IntCounterPasswrd = 0
+                IntCounterPasswrd = (DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length
                 For loopa = 0 To StrBegStamp.Length - 1
                     If Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK > 255 Then
                         If Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 > 255 Then
@@ -158,18 +160,23 @@ SkipToEnd:
             End If
             BlnCancel = False
             FrmDProgrs.BoolAllowExit = True
+            'Windows are shown and hidden by the thread that owns them (Mono hangs otherwise)
+            Invoke(New MethodInvoker(Sub()
             FrmDProgrs.Close()
             Enabled = True
             Focus()
             TreeView1.Select()
             TmrProgress.Stop()
+                                     End Sub))
         Catch ex As Exception
             BlnChanges = False
             BlnCancel = False
+            Invoke(New MethodInvoker(Sub()
             Enabled = True
             FrmDProgrs.BoolAllowExit = True
             FrmDProgrs.Close()
             TmrProgress.Stop()
+                                     End Sub))
             Try
                 SrcFil.Close()
             Catch
@@ -179,12 +186,14 @@ SkipToEnd:
             Catch
             End Try
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Save File")
+            Invoke(New MethodInvoker(Sub()
             If BlnExitOnClose Then
                 Form1.Close()
             Else
                 Form1.Show()
             End If
             Close()
+                                     End Sub))
         End Try
     End Sub
 

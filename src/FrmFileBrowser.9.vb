@@ -61,7 +61,7 @@ Partial Public Class FrmFileBrowser
 
                     ' For example, StrPathIn "C:\A" and StrDir "C:\A\B\C" give the parts "B" and
                     ' "C".
-                    ArrSplitPath.AddRange(StrDir.Remove(0, StrPathIn.Length + 1).Split("\"))
+                    ArrSplitPath.AddRange(StrDir.Remove(0, StrPathIn.Length + 1).Split("\"c, Path.DirectorySeparatorChar))
                     For IntEach As Integer = 0 To ArrSplitPath.Count - 1
                         If String.IsNullOrEmpty(ArrSplitPath.Item(IntEach)) = False Then
                             ' Parts that already have a node are only descended into. Missing ones

@@ -61,9 +61,38 @@ Friend Module Archives
         WaitUntil(Function() browser.Enabled)
     End Sub
 
+    ''' <summary>Presses Save and waits for the save thread and its refresh.</summary>
+    Sub Save(browser As FrmFileBrowser)
+        browser.BtnSave.PerformClick()
+        WaitSaved(browser)
+    End Sub
+
+    Sub WaitSaved(browser As FrmFileBrowser)
+        WaitUntil(Function() Not DirectCast(GetField(browser, "ThrSaveFile"), Threading.Thread).IsAlive AndAlso browser.Enabled)
+    End Sub
+
+    ''' <summary>Extracts the whole root of the browser's archive into a new folder.</summary>
+    Function ExtractAll(browser As FrmFileBrowser) As String
+        Dim dest As String = NewFolder()
+        browser.CombBoxView.SelectedItem = "TreeView"
+        browser.TreeView1.SelectedNode = browser.TreeView1.Nodes(0)
+        browser.FolBrFileExtrct.SelectedPath = dest
+        PickFolder()
+        browser.BtnExtr.PerformClick()
+        WaitForSteps()
+        CloseProgress(browser)
+        Return dest
+    End Function
+
+    ''' <summary>Names of the nodes below the path, in tree order.</summary>
+    Function Names(browser As FrmFileBrowser, path As String) As String()
+        Return NodeAt(browser, path).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
+    End Function
+
     ''' <summary>The node at a path below the root, such as "fol\sub".</summary>
     Function NodeAt(browser As FrmFileBrowser, path As String) As TreeNode
         Dim node As TreeNode = browser.TreeView1.Nodes(0)
+        If path = "" Then Return node
         For Each part As String In path.Split("\"c)
             node = node.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
         Next
