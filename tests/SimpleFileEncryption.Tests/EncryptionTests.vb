@@ -46,6 +46,32 @@ Public Class EncryptionTests
     End Sub
 
     <Fact>
+    Public Sub EncryptAndDecryptFileButtonsRoundTrip()
+        Dim dir As String = NewFolder()
+        Dim content As Byte() = Enumerable.Range(0, 600).Select(Function(i) CByte((i * 13) Mod 256)).ToArray()
+        Dim src As String = Path.Combine(dir, "b.bin")
+        File.WriteAllBytes(src, content)
+        RunSta(Sub()
+                   Dim frm As Form1 = Main()
+                   PickFile(src)
+                   PickFile(Path.Combine(dir, "b.bin.snkef"))
+                   Password("pw12", hint:="button hint")
+                   frm.BtnEnc.PerformClick()
+                   Dim progress As FrmProgrs = DirectCast(GetField(frm, "FrmDProgrs"), FrmProgrs)
+                   WaitUntil(Function() progress.BoolAllowExit)
+                   Assert.Equal("Encryption Done..!", progress.LblWait.Text)
+                   progress.Close()
+                   Assert.True(frm.Visible)
+                   PickFile(Path.Combine(dir, "b.bin.snkef"))
+                   PickFile(Path.Combine(dir, "out.bin"))
+                   Password("pw12")
+                   frm.BtnDecr.PerformClick()
+                   WaitUntil(Function() frm.ThrDec IsNot Nothing AndAlso Not frm.ThrDec.IsAlive)
+               End Sub)
+        Assert.Equal(content, File.ReadAllBytes(Path.Combine(dir, "out.bin")))
+    End Sub
+
+    <Fact>
     Public Sub RefusedPasswordKeepsTheDialogOpen()
         Dim dir As String = NewFolder()
         Password("", "")
