@@ -9,7 +9,10 @@ log=$(mktemp)
 for try in 1 2 3; do
   xvfb-run -a -s "-screen 0 1280x1024x24" env MONO_IOMAP=all dotnet test tests/SimpleFileEncryption.Tests 2>&1 | tee "$log"
   rc=${PIPESTATUS[0]}
-  grep -q "Test host process crashed" "$log" || exit "$rc"
+  if ! grep -q "Test host process crashed" "$log"; then
+    grep -oE "Failed: +[0-9]+, Passed: +[0-9]+" "$log" | tail -n 1 | tr -d , | awk '{print $4 " passed, " $2 " failed"}'
+    exit "$rc"
+  fi
   echo "The test host crashed in native code (run $try); running the tests again."
 done
 exit 1

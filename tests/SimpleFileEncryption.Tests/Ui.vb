@@ -96,7 +96,6 @@ Friend Module Ui
     Private Sub Poll(state As Object)
         Try
             Dim top As Form = TopForm()
-            If Environment.GetEnvironmentVariable("SFE_DEBUG") <> "" Then IO.File.AppendAllText("/tmp/poll.log", Now.ToString("HH:mm:ss.fff") & " " & Describe() & " | " & StepsLeft() & vbLf)
             SyncLock Steps
                 If top Is Nothing OrElse Steps.Count = 0 Then Exit Sub
                 If top IsNot LastActed Then SeenOther = True
