@@ -34,6 +34,8 @@ Public Class FrmProgrs
                         Catch ex As Exception
                         End Try
                         Form1.Close()
+                        'The program ends here; hiding below would show a new main window
+                        Exit Sub
                     End If
                 ElseIf StrSender = "filebrowser" Then
                     FrmFileBrowser.Visible = True

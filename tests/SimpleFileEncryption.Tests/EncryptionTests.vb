@@ -91,6 +91,23 @@ Public Class EncryptionTests
         Assert.Contains("fol\sub\y.txt!", header)
     End Sub
 
+    <Fact>
+    Public Sub EncryptFolderFromCommandLineEndsWhenItsProgressCloses()
+        Dim fol As String = SampleFolder(NewFolder())
+        PickFile(fol & ".snked")
+        Password("pw12")
+        RunSta(Sub()
+                   Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
+                   frm.Show()
+                   WaitUntil(Function() frm.ThrEncFol IsNot Nothing AndAlso Not frm.ThrEncFol.IsAlive)
+                   DirectCast(GetField(frm, "FrmDProgrs"), FrmProgrs).Close()
+                   WaitUntil(Function() frm.IsDisposed)
+                   Pause(500)
+                   Assert.DoesNotContain(OpenForms(), Function(f) f.Visible AndAlso Not TypeOf f Is FrmProgrs)
+               End Sub, "/encfol", fol)
+        Assert.Contains("fol\sub\y.txt!", ArchiveHeader(fol & ".snked", "pw12"))
+    End Sub
+
     ''' <summary>Decodes the folder header at the end of an archive (the archive format's own rule).</summary>
     Friend Shared Function ArchiveHeader(archive As String, pass As String) As String
         Dim bytes As Byte() = File.ReadAllBytes(archive)
