@@ -1,13 +1,6 @@
 Imports SimpleFileEncryption
 
 Public Class MainWindowTests
-    Private Shared Function Main() As Form1
-        Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
-        frm.Show()
-        WaitUntil(Function() frm.Visible)
-        Return frm
-    End Function
-
     <Fact>
     Public Sub MainWindowLoadsWithNoArguments()
         RunSta(Sub()

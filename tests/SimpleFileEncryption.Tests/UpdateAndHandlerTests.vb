@@ -3,13 +3,6 @@ Imports SimpleFileEncryption
 
 ''' <summary>Check For Updates against the stand-in of stubs/update-server.sh; Register Handler.</summary>
 Public Class UpdateAndHandlerTests
-    Private Shared Function Main() As Form1
-        Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1
-        frm.Show()
-        WaitUntil(Function() frm.Visible)
-        Return frm
-    End Function
-
     <Fact>
     Public Sub CheckForUpdatesReportsTheNewerVersion()
         RunSta(Sub()
