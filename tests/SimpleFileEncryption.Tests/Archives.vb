@@ -43,6 +43,23 @@ Friend Module Archives
         Return archive
     End Function
 
+    Private SampleDir As String
+
+    ''' <summary>
+    ''' A copy, in a new folder, of SampleFolder and its archive fol.snked (password pw12), which
+    ''' Encrypt Folder makes once for all the tests.
+    ''' </summary>
+    Function SampleArchive() As String
+        If SampleDir Is Nothing Then
+            Dim dir As String = NewFolder()
+            EncryptFolder(SampleFolder(dir), "pw12")
+            SampleDir = dir
+        End If
+        Dim copy As String = NewFolder()
+        My.Computer.FileSystem.CopyDirectory(SampleDir, copy, True)
+        Return Path.Combine(copy, "fol.snked")
+    End Function
+
     ''' <summary>Opens the archive with Decrypt Folder and waits for the browser.</summary>
     Function OpenArchive(archive As String, pass As String) As FrmFileBrowser
         Dim frm As Form1 = Main()

@@ -22,7 +22,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub DecryptFolderOpensTheTree()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    Assert.Equal({"sub", "a.txt", "p.png", "r.rtf"}, ListNames(browser))
@@ -34,7 +34,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub WrongPasswordSaysSoAndReturnsToTheMainWindow()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim frm As Form1 = Main()
                    PickFile(archive)
@@ -49,7 +49,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub EveryViewShowsTheFolder()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    For Each pair In {("Large Icon", View.LargeIcon), ("Small Icon", View.SmallIcon), ("List", View.List), ("Tile", View.Tile), ("Details", View.Details)}
@@ -71,7 +71,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub PathBoxAndBackNavigate()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenArchive(archive, "pw12")
                    browser.CmbBxDirList.Text = "\\fol\sub"
@@ -87,7 +87,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub RootCanNotBeRenamedOrDeleted()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenArchive(archive, "pw12")
                    browser.CombBoxView.SelectedItem = "TreeView"
@@ -103,7 +103,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub SelectingAFileShowsItsSizeAndDates()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    SelectItem(browser, "a.txt")
@@ -117,7 +117,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub ColumnClickAndSortMenuSort()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    CallPrivate(browser, "LstViewSearch_ColumnClick", browser.ListView1, New ColumnClickEventArgs(1))
@@ -131,7 +131,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub ContextMenuIsAttachedAndChoosesItsItems()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    Assert.Same(browser.ConMenuFiles, browser.ListView1.ContextMenu)
@@ -147,7 +147,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub PreviewShowsImageTextAndRichText()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    SelectItem(browser, "p.png")
@@ -163,8 +163,8 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub ExtractGivesTheSameBytes()
-        Dim dir As String = NewFolder()
-        Dim archive As String = EncryptFolder(SampleFolder(dir), "pw12")
+        Dim archive As String = SampleArchive()
+        Dim dir As String = Path.GetDirectoryName(archive)
         Dim dest As String = NewFolder()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenArchive(archive, "pw12")
@@ -182,8 +182,8 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub ExtractingAgainAsksAndEachAnswerDoesWhatItSays()
-        Dim dir As String = NewFolder()
-        Dim archive As String = EncryptFolder(SampleFolder(dir), "pw12")
+        Dim archive As String = SampleArchive()
+        Dim dir As String = Path.GetDirectoryName(archive)
         Dim dest As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(dest, "sub"))
         For Each name As String In {"a.txt", "p.png", "r.rtf", Path.Combine("sub", "y.txt")}
@@ -214,7 +214,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub OpenExtractsTheFileUnderTheTempFolder()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         Dim extracted As String = Path.Combine(Path.GetTempPath(), "SFE TMP", "fol", "a.txt")
         File.Delete(extracted)
         RunSta(Sub()
@@ -229,7 +229,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub EscapeClosesTheBrowserBackToTheMainWindow()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenArchive(archive, "pw12")
                    CallPrivate(browser, "FrmFileBrowser_KeyDown", browser, New KeyEventArgs(Keys.Escape))
@@ -240,7 +240,7 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub ClosingTheBrowserStartedWithOpnfolEndsTheProgram()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Password("pw12")
                    Dim frm As Form1 = Global.SimpleFileEncryption.My.MyProject.Forms.Form1

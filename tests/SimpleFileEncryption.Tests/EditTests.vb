@@ -27,7 +27,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub AddedFilesAndFoldersAreWrittenIntoTheArchive()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         Dim src As String = NewFolder()
         File.WriteAllText(Path.Combine(src, "one.txt"), "one")
         File.WriteAllText(Path.Combine(src, "two.txt"), "two two")
@@ -72,7 +72,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub NewFolderRenameAndDeleteAreSavedAndLogged()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    Input("made")
@@ -108,7 +108,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub CutCopyAndPasteAreSaved()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    browser.ChkBxSave.Checked = True
@@ -139,7 +139,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub SearchFindsInAllOrTheCurrentFolderAndDeletesFromResults()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    Dim results = Function() browser.LstViewSearch.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(n) n).ToArray()
@@ -167,7 +167,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub RefreshAsksAboutUnsavedChangesAndNoDropsThem()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    Input("made")
@@ -182,7 +182,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub ClosingWithUnsavedChangesAsksFirst()
-        Dim archive As String = EncryptFolder(SampleFolder(NewFolder()), "pw12")
+        Dim archive As String = SampleArchive()
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    Input("made")
