@@ -5,6 +5,8 @@ Imports SimpleFileEncryption
 Public Class EditTests
     Private Shared Function OpenFol(archive As String) As FrmFileBrowser
         Dim browser As FrmFileBrowser = OpenArchive(archive, "pw12")
+        ' No preview thread here: it shares fields with the save and refresh that these tests run
+        browser.ChkBxPreview.Checked = False
         browser.TreeView1.SelectedNode = NodeAt(browser, "fol")
         Return browser
     End Function

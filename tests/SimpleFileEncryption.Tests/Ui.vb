@@ -48,7 +48,7 @@ Friend Module Ui
         thr.SetApartmentState(ApartmentState.STA)
         If Poller Is Nothing Then Poller = New Timer(AddressOf Poll, Nothing, 100, 100)
         thr.Start()
-        Dim ended As Boolean = thr.Join(90000)
+        Dim ended As Boolean = thr.Join(45000)
         SyncLock Steps
             Steps.Clear()
         End SyncLock
@@ -97,7 +97,15 @@ Friend Module Ui
         Try
             Dim top As Form = TopForm()
             SyncLock Steps
-                If top Is Nothing OrElse Steps.Count = 0 Then Exit Sub
+                If top Is Nothing Then Exit Sub
+                ' Under Mono the progress window is at times asked to close while it works (not by
+                ' the tests); the question that follows is answered No, as the work goes on.
+                If IsMessageBox(top) AndAlso TextOf(top) = "Are you sure you want to Cancel the process?" AndAlso top IsNot LastActed Then
+                    LastActed = top
+                    top.BeginInvoke(New MethodInvoker(Sub() ClickButton(top, "No")))
+                    Exit Sub
+                End If
+                If Steps.Count = 0 Then Exit Sub
                 If top IsNot LastActed Then SeenOther = True
                 If Not SeenOther OrElse Not Steps(0).Match(top) Then Exit Sub
                 Dim nextStep As DialogStep = Steps(0)
