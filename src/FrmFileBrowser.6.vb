@@ -4,6 +4,7 @@ Partial Public Class FrmFileBrowser
     Inherits System.Windows.Forms.Form
 
     Sub GetPreview()
+        Dim TmpByt As Byte 'This thread's own byte: the field is also used by SubDecrFol on the UI thread
         Try
             SyncLock SrcFil
                 'The controls are shown by the thread that owns them (Mono hangs otherwise)
