@@ -106,6 +106,14 @@ Friend Module Archives
         Return NodeAt(browser, path).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
     End Function
 
+    ''' <summary>Selects one list item as a click does: selected and focused.</summary>
+    Sub SelectItem(browser As FrmFileBrowser, text As String)
+        browser.ListView1.SelectedItems.Clear()
+        Dim item As ListViewItem = browser.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
+        item.Selected = True
+        item.Focused = True
+    End Sub
+
     ''' <summary>The node at a path below the root, such as "fol\sub".</summary>
     Function NodeAt(browser As FrmFileBrowser, path As String) As TreeNode
         Dim node As TreeNode = browser.TreeView1.Nodes(0)

@@ -3,13 +3,6 @@ Imports SimpleFileEncryption
 
 ''' <summary>The file browser on an archive of SampleFolder: open, browse, preview, extract, open, close.</summary>
 Public Class BrowserTests
-    Private Shared Sub SelectItem(browser As FrmFileBrowser, text As String)
-        browser.ListView1.SelectedItems.Clear()
-        Dim item As ListViewItem = browser.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
-        item.Selected = True
-        item.Focused = True
-    End Sub
-
     Private Shared Function ListNames(browser As FrmFileBrowser) As String()
         Return browser.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
     End Function

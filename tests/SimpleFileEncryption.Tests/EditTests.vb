@@ -15,13 +15,6 @@ Public Class EditTests
         Return browser.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = text)
     End Function
 
-    ''' <summary>Selects one item as a click does: selected and focused.</summary>
-    Private Shared Sub Click(browser As FrmFileBrowser, text As String)
-        browser.ListView1.SelectedItems.Clear()
-        Item(browser, text).Selected = True
-        Item(browser, text).Focused = True
-    End Sub
-
     Private Shared Function Drop(control As Control, point As Drawing.Point, ParamArray paths As String()) As DragEventArgs
         Dim screen As Drawing.Point = control.PointToScreen(point)
         Return New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, screen.X, screen.Y, DragDropEffects.All, DragDropEffects.All)
@@ -86,7 +79,7 @@ Public Class EditTests
                    CallPrivate(browser, "ListView1_AfterLabelEdit", browser.ListView1, New LabelEditEventArgs(Item(browser, "a.txt").Index, "b.txt"))
                    Msg("Do you want to rename the item?", "Yes")
                    CallPrivate(browser, "TreeView1_AfterLabelEdit", browser.TreeView1, New NodeLabelEditEventArgs(NodeAt(browser, "fol\sub"), "sub2"))
-                   Click(browser, "r.rtf")
+                   SelectItem(browser, "r.rtf")
                    Input("nope")
                    browser.BtnDelete.PerformClick()
                    Assert.Contains("r.rtf", Names(browser, "fol"))
@@ -114,15 +107,15 @@ Public Class EditTests
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
                    browser.ChkBxSave.Checked = True
-                   Click(browser, "a.txt")
+                   SelectItem(browser, "a.txt")
                    browser.MenuItmCopy.PerformClick()
                    browser.MenuItmPaste.PerformClick()
-                   Click(browser, "p.png")
+                   SelectItem(browser, "p.png")
                    browser.MenuItmCut.PerformClick()
                    browser.TreeView1.SelectedNode = NodeAt(browser, "fol\sub")
                    browser.MenuItmPaste.PerformClick()
                    browser.TreeView1.SelectedNode = NodeAt(browser, "fol")
-                   Click(browser, "a.txt")
+                   SelectItem(browser, "a.txt")
                    browser.MenuItmCopy.PerformClick()
                    browser.TreeView1.SelectedNode = NodeAt(browser, "fol\sub")
                    browser.MenuItmPaste.PerformClick()
