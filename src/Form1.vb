@@ -208,8 +208,10 @@ Public Class Form1
                 If BlnCancelProcess Then Exit For   'If cancel pressed then exit the for loop
                 If BlnChkProgress Then
                     'Update Progress bar and Label after 2 seconds
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / SrcFil.Length), Integer)
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
+                    End Sub))
                     BlnChkProgress = False
                 End If
             Next
@@ -220,6 +222,7 @@ Public Class Form1
             StrPasswrd = ""
             StrMsg = ""
             FrmDProgrs.BoolAllowExit = True
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             If Not BlnCancelProcess Then
                 FrmDProgrs.ProgBar1.Value = 100
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
@@ -230,6 +233,7 @@ Public Class Form1
                 FrmDProgrs.LblWait.ForeColor = System.Drawing.Color.Red
                 BlnCancelProcess = False
             End If
+            End Sub))
         Catch ex As Exception
             StrPasswrd = ""
             StrMsg = ""
@@ -367,8 +371,10 @@ Public Class Form1
                 If BlnCancelProcess Then Exit For   'If cancel pressed then exit the for loop
                 If BlnChkProgress Then
                     'Update Progress bar and Label after 2 seconds
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / SrcFil.Length), Integer)
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
+                    End Sub))
                     BlnChkProgress = False
                 End If
             Next
@@ -380,6 +386,7 @@ Public Class Form1
             FrmDProgrs.BoolAllowExit = True
             StrPasswrd = ""
             StrMsg = ""
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             If Not BlnCancelProcess Then
                 FrmDProgrs.ProgBar1.Value = 100
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
@@ -390,6 +397,7 @@ Public Class Form1
                 FrmDProgrs.LblWait.ForeColor = System.Drawing.Color.Red
                 BlnCancelProcess = False
             End If
+            End Sub))
         Catch ex As Exception
             StrPasswrd = ""
             StrMsg = ""
@@ -576,11 +584,11 @@ Public Class Form1
     Private Sub TmrExit_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TmrExit.Tick
         Try
             If StrWork.ToLower = "enc" Then
-                If Not ThrEnc.ThreadState = Threading.ThreadState.Running Then
+                If Not ThrEnc.IsAlive Then
                     Me.Close()
                 End If
             ElseIf StrWork.ToLower = "dec" Then
-                If Not ThrDec.ThreadState = Threading.ThreadState.Running Then
+                If Not ThrDec.IsAlive Then
                     Me.Close()
                 End If
             End If
@@ -778,9 +786,11 @@ Public Class Form1
             IntFolderSize += TmpByt.Length + 10
             'Creating File Name Header for files: FilePath-1!StartPos-1~EndPos-1~FileCreationTime-1~FileLastWriteTime-1~FileAttributes-1|FilePath-2!StartPos-2~EndPos-2~FileCreationTime-2~FileLastWriteTime-2~FileAttributes-2|
             For Each Fl As String In FileIO.FileSystem.GetFiles(StrFolPath, FileIO.SearchOption.SearchAllSubDirectories)
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.LblFile.Text = "Current File: " & FileIO.FileSystem.GetFileInfo(Fl).Name
                 FrmDProgrs.ProgBarFile.Value = 0
                 FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & "0" & "%"
+                End Sub))
                 SrcFil = New FileStream(Fl, FileMode.Open, FileAccess.Read, FileShare.Read)
                 Dim LenStr As Long = TmpByt.Length + SrcFil.Length - 1
                 With FileIO.FileSystem.GetFileInfo(Fl)
@@ -807,6 +817,7 @@ Public Class Form1
                     End If
                     If BlnChkProgress Then
                         BlnChkProgress = False
+                        FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                         If ((TmpByt.Length * 100) / IntFolderSize) > 100 Then
                             FrmDProgrs.ProgBar1.Value = 100
                         Else
@@ -815,9 +826,11 @@ Public Class Form1
                         FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & FileCount & "/" & IntFilesCount & ")"
                         FrmDProgrs.ProgBarFile.Value = CType(((SrcLng * 100) / SrcFil.Length), Integer)
                         FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
+                        End Sub))
                     End If
                 Next
                 FileCount += 1
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 If ((TmpByt.Length * 100) / IntFolderSize) > 100 Then
                     FrmDProgrs.ProgBar1.Value = 100
                 Else
@@ -826,6 +839,7 @@ Public Class Form1
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & FileCount & "/" & IntFilesCount & ")"
                 FrmDProgrs.ProgBarFile.Value = 100
                 FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 100%"
+                End Sub))
                 SrcFil.Close()
             Next
             'Encrypting and saving the header file into the encrypted file
@@ -849,12 +863,14 @@ Public Class Form1
                     Exit For
                 End If
                 If BlnChkProgress Then
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     If ((TmpByt.Length * 100) / IntFolderSize) > 100 Then
                         FrmDProgrs.ProgBar1.Value = 100
                     Else
                         FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / IntFolderSize), Integer)
                     End If
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & FileCount & "/" & IntFilesCount & ")"
+                    End Sub))
                     BlnChkProgress = False
                 End If
             Next
@@ -873,6 +889,7 @@ Done:
             StrPasswrd = ""
             StrMsg = ""
             FrmDProgrs.BoolAllowExit = True
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             If Not BlnCancelProcess Then
                 FrmDProgrs.ProgBar1.Value = 100
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: 100% (" & FileCount & "/" & IntFilesCount & ")"
@@ -883,6 +900,7 @@ Done:
                 FrmDProgrs.LblWait.ForeColor = System.Drawing.Color.Red
                 BlnCancelProcess = False
             End If
+            End Sub))
         Catch ex As Exception
             StrPasswrd = ""
             StrMsg = ""

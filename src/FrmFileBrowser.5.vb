@@ -26,8 +26,10 @@ Partial Public Class FrmFileBrowser
                 StrBegStamp &= "<"
                 For IntCounterNode = 1 To TreeView1.GetNodeCount(True)
                     If TrNodeStampFiles.FullPath.Length > 2 Then
+                        FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                         FrmDProgrs.LblFile.Text = "Saving File: " & TrNodeStampFiles.FullPath
                         FrmDProgrs.LblSaveTo.Text = ""
+                        End Sub))
                         If TrNodeStampFiles.ImageKey.Contains("0folder") Then
                             If TrNodeStampFiles.Tag = "" Then
                                 StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "|"
@@ -43,8 +45,10 @@ Partial Public Class FrmFileBrowser
                                 DestFile.WriteByte((SrcFil.ReadByte - Asc(StrPasswrd.Chars((SrcFil.Position - MsgLstChr - 2) Mod StrPasswrd.Length)) + Asc(StrPasswrd.Chars((DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length)) + 256) Mod 256)
                                 If BlnShowProgress Then
                                     BlnShowProgress = False
+                                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                                     FrmDProgrs.ProgBarFile.Value = loopa * 100 \ LongLenNewFil
                                     FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
+                                    End Sub))
                                 End If
                                 If BlnCancel Then
                                     GoTo SkipToEnd
@@ -76,8 +80,10 @@ Partial Public Class FrmFileBrowser
                                     End If
                                     If BlnShowProgress Then
                                         BlnShowProgress = False
+                                        FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                                         FrmDProgrs.ProgBarFile.Value = loopa * 100 \ FilInfo.Length
                                         FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
+                                        End Sub))
                                     End If
                                     If BlnCancel Then
                                         GoTo SkipToEnd
@@ -102,10 +108,12 @@ Partial Public Class FrmFileBrowser
                         TrNodeStampFiles = TrNodeStampFiles.NextNode
                     End If
 LoopEndPart:        BlnShowProgress = False
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.ProgBarFile.Value = 100
                     FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 100%"
                     FrmDProgrs.ProgBar1.Value = IntCounterNode * 95 / TreeView1.GetNodeCount(True)
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & IntCounterNode & "/" & IntTotFilesToProgrs & ")"
+                    End Sub))
                     If BlnCancel Then
                         GoTo SkipToEnd
                     End If
@@ -128,10 +136,12 @@ LoopEndPart:        BlnShowProgress = False
                         IntCounterPasswrd += 1
                     End If
                 Next
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.ProgBar1.Value = 100
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: 100% (" & IntTotFilesToProgrs & "/" & IntTotFilesToProgrs & ")"
                 FrmDProgrs.LblWait.Text = "Done..!"
                 FrmDProgrs.LblWait.ForeColor = Color.DarkGreen
+                End Sub))
             End SyncLock
 SkipToEnd:
             If BlnCancel Then

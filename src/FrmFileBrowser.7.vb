@@ -253,26 +253,34 @@ FinishSearch:
     End Sub
     Public Sub SubExtrTmp(ByVal TrNod As TreeNode)
         Try
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             FrmDProgrs.LblProgrss.Text = "Overall Progress: 0%"
+            End Sub))
             IntTotFilesToProgrs = 0 : IntTotFilesProgrsd = 0
 
             ' The total includes the node itself plus every descendant.
             IntTotFilesToProgrs = TrNod.GetNodeCount(True) + 1
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             FrmDProgrs.LblProgrss.Text = "Overall Progress: 0% (0/" & IntTotFilesToProgrs & ")"
+            End Sub))
             SubExtrTrNod(TrNod)
             If BlnCancel = True Then
             End If
             If BlnCancel = True Then
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
                 FrmDProgrs.LblWait.Text = "Process canceled by user..!"
                 FrmDProgrs.LblWait.ForeColor = Color.Red
+                End Sub))
             Else
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.ProgBarFile.Value = 100
                 FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 100%"
                 FrmDProgrs.ProgBar1.Value = 100
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: 100%"
                 FrmDProgrs.LblWait.Text = "Done..!"
                 FrmDProgrs.LblWait.ForeColor = Color.DarkGreen
+                End Sub))
                 ' The extracted entry is opened with its default program only when not canceled.
                 ' This is the file or folder under the temp copy of its parent path.
                 Process.Start(StrExtrFilePath & "\" & TrNod.Text)
@@ -353,7 +361,9 @@ FinishSearch:
             IntTotFilesToProgrs = 0 : IntTotFilesProgrsd = 0
             If CombBoxView.SelectedItem.ToString.ToLower = "treeview" Then
                 IntTotFilesToProgrs = TreeView1.SelectedNode.GetNodeCount(True) + 1
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: 0% (0/" & IntTotFilesToProgrs & ")"
+                End Sub))
                 SubExtrTrNod(TreeView1.SelectedNode)
                 If BlnCancel = True Then
                 End If
@@ -366,7 +376,9 @@ FinishSearch:
                         ' before extraction starts.
                         IntTotFilesToProgrs = IntTotFilesToProgrs + CType(ArrTrNodSrchColl.Item(LstViewSearch.Items(LstItm.Name).Name), TreeNode).GetNodeCount(True)
                     Next
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: 0% (0/" & IntTotFilesToProgrs & ")"
+                    End Sub))
                     For Each LstItm As ListViewItem In LstViewSearch.SelectedItems
                         SubExtrTrNod(CType(ArrTrNodSrchColl.Item(LstViewSearch.Items(LstItm.Name).Name), TreeNode))
 
@@ -381,7 +393,9 @@ FinishSearch:
                             IntTotFilesToProgrs = IntTotFilesToProgrs + TrNodeLstViewDir.Nodes(LstItm.Name).GetNodeCount(True)
                         End If
                     Next
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: 0% (0/" & IntTotFilesToProgrs & ")"
+                    End Sub))
                     For Each LstItm As ListViewItem In ListView1.SelectedItems
                         If TrNodeLstViewDir.Nodes.ContainsKey(LstItm.Name) Then
                             SubExtrTrNod(TrNodeLstViewDir.Nodes(LstItm.Name))
@@ -391,6 +405,7 @@ FinishSearch:
                     Next
                 End If
             End If
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             If BlnCancel = True Then
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & IntTotFilesProgrsd & "/" & IntTotFilesToProgrs & ")"
                 FrmDProgrs.LblWait.Text = "Process canceled by user..!"
@@ -406,6 +421,7 @@ FinishSearch:
                 ' next SubThrExtr reuses it without showing the folder dialog.
                 StrExtrFilePath = ""
             End If
+            End Sub))
             BlnShowProgress = False
             BlnCancel = False
             FrmDProgrs.BoolAllowExit = True

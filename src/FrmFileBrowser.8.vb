@@ -26,10 +26,12 @@ Partial Public Class FrmFileBrowser
                 End If
 
                 For J As Integer = 1 To NodNumofNodesToExtract
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.LblFile.Text = "File: " & NodFirstchildNode.FullPath
                     FrmDProgrs.LblSaveTo.Text = "Save to: " & StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters)
                     FrmDProgrs.ProgBarFile.Value = 0
                     FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 0%"
+                    End Sub))
                     If NodFirstchildNode.ImageKey.Contains("0folder") Then
                         My.Computer.FileSystem.CreateDirectory(StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters))
                     Else
@@ -90,13 +92,17 @@ Partial Public Class FrmFileBrowser
                     If BlnCancel Then : Exit Sub : End If
                     IntTotFilesProgrsd += 1
                     BlnShowProgress = False
+                    FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                     FrmDProgrs.ProgBar1.Value = (IntTotFilesProgrsd * 100) \ IntTotFilesToProgrs : FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & IntTotFilesProgrsd & "/" & IntTotFilesToProgrs & ")"
+                    End Sub))
                 Next
             Else
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.LblFile.Text = "File: " & TrNodeToExtr.FullPath
                 FrmDProgrs.LblSaveTo.Text = "Save to: " & StrExtrFilePath & "\" & TrNodeToExtr.Text
                 FrmDProgrs.ProgBarFile.Value = 0
                 FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 0%"
+                End Sub))
 
                 If My.Computer.FileSystem.FileExists(StrExtrFilePath & "\" & TrNodeToExtr.Text) Then
                     If StrExtrFileDlg = "" Then
@@ -142,7 +148,9 @@ Partial Public Class FrmFileBrowser
                 If BlnCancel Then : Exit Sub : End If
                 IntTotFilesProgrsd += 1
                 BlnShowProgress = False
+                FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                 FrmDProgrs.ProgBar1.Value = (IntTotFilesProgrsd * 100) \ IntTotFilesToProgrs : FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & IntTotFilesProgrsd & "/" & IntTotFilesToProgrs & ")"
+                End Sub))
             End If
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Prepair Extract File")
@@ -181,8 +189,10 @@ Partial Public Class FrmFileBrowser
                         End If
                         If BlnShowProgress Then
                             BlnShowProgress = False
+                            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
                             FrmDProgrs.ProgBarFile.Value = CInt((I * 100L) \ BytNumLoop)
                             FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
+                            End Sub))
                         End If
                         If BlnCancel Then
                             FilSys.Close()
@@ -199,8 +209,10 @@ Partial Public Class FrmFileBrowser
             Catch ex As Exception
             End Try
 
+            FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
             FrmDProgrs.ProgBarFile.Value = 100
             FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 100%"
+            End Sub))
         Catch ex As Exception
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Extract File")
         End Try

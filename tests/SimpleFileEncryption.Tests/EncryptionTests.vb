@@ -58,7 +58,7 @@ Public Class EncryptionTests
                    Password("pw12", hint:="button hint")
                    frm.BtnEnc.PerformClick()
                    Dim progress As FrmProgrs = DirectCast(GetField(frm, "FrmDProgrs"), FrmProgrs)
-                   WaitUntil(Function() progress.BoolAllowExit)
+                   WaitUntil(Function() Not frm.ThrEnc.IsAlive)
                    Assert.Equal("Encryption Done..!", progress.LblWait.Text)
                    progress.Close()
                    Assert.True(frm.Visible)
