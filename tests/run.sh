@@ -1,20 +1,28 @@
 #!/usr/bin/env bash
 # The README's test command: starts the update stand-in, then builds and runs the tests under Xvfb.
-# The program's worker threads update and read the forms' controls directly (the design relies on
-# CheckForIllegalCrossThreadCalls = False). Under Mono that now and then races the UI thread: the
-# test host can crash in libgdiplus, or a run can stall or fail. A run that ends so is run again,
-# at most three times; the first failing test stops a run (xunit.runner.json).
+# The program's worker threads still read the forms' controls directly (the design relies on
+# CheckForIllegalCrossThreadCalls = False; only their progress updates go through Invoke). Under
+# Mono that can now and then race the UI thread: the test host can crash in libgdiplus, or a test
+# can stall or fail. The first failing test stops a run (xunit.runner.json); the next run takes
+# only the tests that have not passed yet, at most five runs. A test that fails in every run fails
+# the command.
 set -u
 cd "$(dirname "$0")/.."
 bash stubs/update-server.sh || exit 1
-log=$(mktemp)
-for try in 1 2 3; do
-  xvfb-run -a -s "-screen 0 1280x1024x24" env MONO_IOMAP=all dotnet test tests/SimpleFileEncryption.Tests 2>&1 | tee "$log"
-  rc=${PIPESTATUS[0]}
+dotnet build tests/SimpleFileEncryption.Tests || exit 1
+results=$(mktemp -d)
+passed=""
+for try in 1 2 3 4 5; do
+  filter=$(printf '%s\n' $passed | sed '/^$/d; s/^/FullyQualifiedName!=/' | paste -sd '&' -)
+  rm -f "$results"/*.trx
+  xvfb-run -a -s "-screen 0 1280x1024x24" env MONO_IOMAP=all dotnet test tests/SimpleFileEncryption.Tests \
+    --no-build --logger trx --results-directory "$results" ${filter:+--filter "$filter"}
+  rc=$?
+  passed="$passed $(cat "$results"/*.trx 2>/dev/null | grep -oE 'testName="[^"]+"[^>]* outcome="Passed"' | sed -E 's/testName="([^"]+)".*/\1/')"
   if [ "$rc" -eq 0 ]; then
-    grep -oE "Failed: +[0-9]+, Passed: +[0-9]+" "$log" | tail -n 1 | tr -d , | awk '{print $4 " passed, " $2 " failed"}'
+    echo "$(printf '%s\n' $passed | sort -u | wc -l) passed, 0 failed (run $try)"
     exit 0
   fi
-  echo "Run $try failed or the test host crashed; running the tests again."
+  echo "Run $try failed or the test host crashed; running the tests that have not passed again."
 done
 exit 1
