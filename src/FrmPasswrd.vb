@@ -47,7 +47,7 @@ Public Class FrmPasswrd
     Private Sub FrmPasswrd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' The mode comes from the label prefix the caller sets, compared without case. Other
-            ' text leaves the designer defaults and BlnDecrypting False.
+            ' text leaves the dialog as its last use left it.
             If LblFile.Text.ToLower.StartsWith("decrypt file:") Then
                 LblFile.ForeColor = Color.Blue
                 LblSaveTo.ForeColor = Color.DarkGreen
@@ -60,6 +60,8 @@ Public Class FrmPasswrd
                 LblSaveTo.ForeColor = Color.Blue
                 ChkAddExt.Enabled = True
                 ChkBxOpnFil.Enabled = False
+                TxtBxPassCon.Enabled = True
+                BlnDecrypting = False
             ElseIf LblFile.Text.ToLower.StartsWith("decrypt folder:") Then
                 LblFile.ForeColor = Color.Blue
                 LblSaveTo.ForeColor = Color.DarkGreen
@@ -72,6 +74,8 @@ Public Class FrmPasswrd
                 LblSaveTo.ForeColor = Color.Blue
                 ChkAddExt.Enabled = False
                 ChkBxOpnFil.Enabled = False
+                TxtBxPassCon.Enabled = True
+                BlnDecrypting = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -72,6 +72,34 @@ Public Class EncryptionTests
     End Sub
 
     <Fact>
+    Public Sub EncryptAfterDecryptAsksForTheConfirmationAgain()
+        Dim dir As String = NewFolder()
+        Dim enc As String = EncryptedFile(dir, New Byte() {1, 2, 3}, "pw12", "")
+        Dim src As String = Path.Combine(dir, "c.bin")
+        File.WriteAllBytes(src, New Byte() {4, 5, 6})
+        RunSta(Sub()
+                   Dim frm As Form1 = Main()
+                   PickFile(enc)
+                   PickFile(Path.Combine(dir, "out.bin"))
+                   Password("pw12")
+                   frm.BtnDecr.PerformClick()
+                   WaitUntil(Function() frm.ThrDec IsNot Nothing AndAlso Not frm.ThrDec.IsAlive)
+                   DirectCast(GetField(frm, "FrmDProgrs"), FrmProgrs).Close()
+                   PickFile(src)
+                   PickFile(src & ".snkef")
+                   Password("pw34", "pw35")
+                   Msg("Password Not Match")
+                   Password("pw34")
+                   frm.BtnEnc.PerformClick()
+                   WaitUntil(Function() Not frm.ThrEnc.IsAlive)
+               End Sub)
+        Assert.Equal(1, Messages.Count)
+        Password("pw34")
+        RunCommandLine("/dec", src & ".snkef", "/ext")
+        Assert.Equal(New Byte() {4, 5, 6}, File.ReadAllBytes(Path.Combine(dir, "(Decrypted 0) c.bin")))
+    End Sub
+
+    <Fact>
     Public Sub RefusedPasswordKeepsTheDialogOpen()
         Dim dir As String = NewFolder()
         Password("", "")
