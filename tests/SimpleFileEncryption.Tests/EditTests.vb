@@ -161,6 +161,30 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub RenameInSearchResultsIsSaved()
+        Dim archive As String = SampleArchive()
+        RunSta(Sub()
+                   Dim browser As FrmFileBrowser = OpenFol(archive)
+                   Answer(Of FrmSearch)(Sub(f)
+                                            f.TxtBxSearch.Text = "y.txt"
+                                            f.BtnSearch.PerformClick()
+                                        End Sub)
+                   browser.BtnSearch.PerformClick()
+                   browser.LstViewSearch.Items(0).Selected = True
+                   browser.MenuItmRen.PerformClick()
+                   ' Mono's ListView keeps its label edit box in its inner item control
+                   Dim box As TextBox = DirectCast(GetField(GetField(browser.LstViewSearch, "item_control"), "edit_text_box"), TextBox)
+                   Assert.True(box.Visible)
+                   box.Text = "z.txt"
+                   Msg("Do you want to Rename the File(s)?", "Yes")
+                   CallPrivate(box, "OnKeyDown", New KeyEventArgs(Keys.Return))
+                   Save(browser)
+                   browser.Close()
+                   Assert.Equal({"z.txt"}, Names(OpenArchive(archive, "pw12"), "fol\sub"))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RefreshAsksAboutUnsavedChangesAndNoDropsThem()
         Dim archive As String = SampleArchive()
         RunSta(Sub()
