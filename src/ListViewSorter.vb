@@ -60,7 +60,7 @@ Friend Class ListViewSorter
           intResult = String.Compare(CType(x, ListViewItem).ImageKey, CType(y, ListViewItem).ImageKey)
         End If
       End If
-    ElseIf (CType(x, ListViewItem).ListView.Columns(IntColumnNum).Text.ToLower() = "attributes" Or CType(x, ListViewItem).ListView.Columns(IntColumnNum).Text.ToLower() = "path" Or CType(x, ListViewItem).ListView.Columns(IntColumnNum).Text.ToLower() = "extension" AndAlso CType(x, ListViewItem).SubItems.Count > IntColumnNum AndAlso CType(y, ListViewItem).SubItems.Count > IntColumnNum) Then
+    ElseIf ((CType(x, ListViewItem).ListView.Columns(IntColumnNum).Text.ToLower() = "attributes" Or CType(x, ListViewItem).ListView.Columns(IntColumnNum).Text.ToLower() = "path" Or CType(x, ListViewItem).ListView.Columns(IntColumnNum).Text.ToLower() = "extension") AndAlso CType(x, ListViewItem).SubItems.Count > IntColumnNum AndAlso CType(y, ListViewItem).SubItems.Count > IntColumnNum) Then
       If (CType(x, ListViewItem).ImageKey.Contains("0folder") AndAlso CType(y, ListViewItem).ImageKey.Contains("0folder")) Then
         intResult = String.Compare(CType(x, ListViewItem).SubItems(IntColumnNum).Text, CType(y, ListViewItem).SubItems(IntColumnNum).Text)
       ElseIf (Not CType(x, ListViewItem).ImageKey.Contains("0folder") AndAlso Not CType(y, ListViewItem).ImageKey.Contains("0folder")) Then

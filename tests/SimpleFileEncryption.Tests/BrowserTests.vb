@@ -123,6 +123,22 @@ Public Class BrowserTests
     End Sub
 
     <Fact>
+    Public Sub SortByAttributesOrdersByTheAttributesColumn()
+        Dim fol As String = SampleFolder(NewFolder())
+        File.SetAttributes(Path.Combine(fol, "r.rtf"), FileAttributes.ReadOnly)
+        Dim archive As String = EncryptFolder(fol, "pw12")
+        RunSta(Sub()
+                   Dim browser As FrmFileBrowser = OpenFol(archive)
+                   browser.MenuItmAttrib.PerformClick()
+                   Assert.Equal("sort_arrow_up", browser.ClmAttrib.ImageKey)
+                   Assert.Equal("r.rtf", ListNames(browser).Last())
+                   browser.TreeView1.SelectedNode = NodeAt(browser, "fol\sub")
+                   browser.TreeView1.SelectedNode = NodeAt(browser, "fol")
+                   Assert.Equal("r.rtf", ListNames(browser).Last())
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ContextMenuIsAttachedAndChoosesItsItems()
         Dim archive As String = SampleArchive()
         RunSta(Sub()
