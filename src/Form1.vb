@@ -40,7 +40,7 @@ Public Class Form1
                 My.Computer.Network.DownloadFile("http://updates.example/softwares/versions/simple_file_encryption.txt", My.Computer.FileSystem.SpecialDirectories.Temp & "\simple_file_encryption.txt")
                 tmpstr = FileIO.FileSystem.ReadAllText(My.Computer.FileSystem.SpecialDirectories.Temp & "\simple_file_encryption.txt")
                 tmpver = tmpstr.Remove(tmpstr.IndexOf("="))
-                If tmpver > My.Application.Info.Version.Major.ToString Then
+                If CInt(tmpver) > My.Application.Info.Version.Major Then
                     tmpstr = tmpstr.Remove(0, tmpstr.IndexOf("=") + 1)
                     tmpache = tmpstr.Remove(tmpstr.IndexOf("="))
                     tmplink = tmpstr.Remove(0, tmpstr.LastIndexOf("=") + 1)
@@ -150,8 +150,8 @@ Public Class Form1
             Loop
             ThrEnc = New Threading.Thread(AddressOf SubEncr)
             ThrEnc.SetApartmentState(Threading.ApartmentState.STA)
+            TmrProgress.Start() 'Started before the worker, which stops it when done
             ThrEnc.Start()
-            TmrProgress.Start()
         Catch ex As Exception
             FrmDProgrs.BoolAllowExit = True
             FrmDProgrs.LblWait.Text = "Encryption Failed," & vbCrLf & ex.Message
@@ -209,7 +209,7 @@ Public Class Form1
                 If BlnChkProgress Then
                     'Update Progress bar and Label after 2 seconds
                     FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                    FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / SrcFil.Length), Integer)
+                    FrmDProgrs.ProgBar1.Value = CType(((SrcFil.Position * 100) / SrcFil.Length), Integer)
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
                     End Sub))
                     BlnChkProgress = False
@@ -323,12 +323,13 @@ Public Class Form1
             Loop
             ThrDec = New Threading.Thread(AddressOf SubDecr)
             ThrDec.SetApartmentState(Threading.ApartmentState.STA)
+            TmrProgress.Start() 'Started before the worker, which stops it when done
             ThrDec.Start()
-            TmrProgress.Start()
         Catch ex As Exception
             FrmDProgrs.BoolAllowExit = True
             FrmDProgrs.LblWait.Text = "Decrypting Failed.." & vbCrLf & ex.Message
             FrmDProgrs.LblWait.ForeColor = System.Drawing.Color.Red
+            If SrcFil IsNot Nothing Then SrcFil.Close()
             MsgBox(ex.Message & vbCrLf & vbCrLf & "Error: Prepair Decryption")
         End Try
         Exit Sub
@@ -382,7 +383,7 @@ Public Class Form1
             BlnChkProgress = False
             SrcFil.Close()
             TmpByt.Close()
-            If BlnOpnFil Then Process.Start(StrSavePath)
+            If BlnOpnFil And Not BlnCancelProcess Then Process.Start(StrSavePath)
             FrmDProgrs.BoolAllowExit = True
             StrPasswrd = ""
             StrMsg = ""
@@ -730,8 +731,8 @@ Public Class Form1
             Loop
             ThrEncFol = New Threading.Thread(AddressOf SubEncrFol)
             ThrEncFol.SetApartmentState(Threading.ApartmentState.STA)
+            TmrProgress.Start() 'Started before the worker, which stops it when done
             ThrEncFol.Start()
-            TmrProgress.Start()
         Catch ex As Exception
             FrmDProgrs.BoolAllowExit = True
             FrmDProgrs.LblWait.Text = "Encryption Failed," & vbCrLf & ex.Message

@@ -28,14 +28,14 @@ Friend Module Archives
     End Function
 
     ''' <summary>Encrypts the folder into fol.snked beside it through the Encrypt Folder button.</summary>
-    Function EncryptFolder(fol As String, pass As String) As String
+    Function EncryptFolder(fol As String, pass As String, Optional hint As String = Nothing) As String
         Dim archive As String = fol & ".snked"
         RunSta(Sub()
                    Dim frm As Form1 = Main()
                    frm.FolDlgEncFol.SelectedPath = fol
                    PickFolder()
                    PickFile(archive)
-                   Password(pass)
+                   Password(pass, hint:=hint)
                    frm.BtnEncFol.PerformClick()
                    WaitForSteps()
                    WaitUntil(Function() frm.ThrEncFol IsNot Nothing AndAlso Not frm.ThrEncFol.IsAlive)

@@ -21,12 +21,14 @@ Public Class EncryptionTests
 
     <Fact>
     Public Sub EncryptFileFromCommandLineStoresTheHint()
-        Dim dir As String = NewFolder()
         Dim content As Byte() = Enumerable.Range(0, 256).Select(Function(i) CByte(i)).ToArray()
-        Dim enc As String = EncryptedFile(dir, content, "pw12", "my hint")
-        Dim bytes As Byte() = File.ReadAllBytes(enc)
-        Assert.Equal(2 + bytes(1) + "my hint".Length + 256, bytes.Length)
-        Assert.NotEqual(content, bytes.Skip(bytes.Length - 256).ToArray())
+        ' The hint box takes at most 252 characters; the longest hint must fit as well
+        For Each hint As String In {"my hint", New String("h"c, 252)}
+            Dim enc As String = EncryptedFile(NewFolder(), content, "pw12", hint)
+            Dim bytes As Byte() = File.ReadAllBytes(enc)
+            Assert.Equal(2 + bytes(1) + hint.Length + 256, bytes.Length)
+            Assert.NotEqual(content, bytes.Skip(bytes.Length - 256).ToArray())
+        Next
     End Sub
 
     <Fact>
@@ -114,7 +116,7 @@ Public Class EncryptionTests
     <Fact>
     Public Sub EncryptFolderButtonWritesBackslashHeader()
         Dim fol As String = SampleFolder(NewFolder())
-        Dim header As String = ArchiveHeader(EncryptFolder(fol, "pw12"), "pw12")
+        Dim header As String = ArchiveHeader(EncryptFolder(fol, "pw12", New String("h"c, 252)), "pw12")
         Assert.Contains("fol\sub~", header)
         Assert.Contains("fol\sub\y.txt!", header)
     End Sub
