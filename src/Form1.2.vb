@@ -53,10 +53,10 @@ Partial Public Class FrmFileBrowser
                 IntWaitCount = 0
                 TmrListViewItmSel.Stop()
             ElseIf LastFocusedItm Is Nothing Then
-                ' With no previous item, the first list item becomes the baseline, so the next
-                ' tick has something to compare the focused item against. On an empty list the
+                ' With no previous item, an item of no list becomes the baseline, so the next
+                ' tick shows whichever item is focused, the first one too. On an empty list the
                 ' timer just stops.
-                If LstViewToChk.Items.Count > 0 Then LastFocusedItm = LstViewToChk.Items(0) Else TmrListViewItmSel.Stop()
+                If LstViewToChk.Items.Count > 0 Then LastFocusedItm = New ListViewItem Else TmrListViewItmSel.Stop()
             ElseIf Not LstViewToChk.FocusedItem Is LastFocusedItm Then 'runs when user has not selected same item for 500ms
                 TmrListViewItmSel.Stop()
                 IntWaitCount = 0
@@ -102,9 +102,9 @@ Partial Public Class FrmFileBrowser
                     StrFileSize = StrFileSizeTemp
                     If StrFileSizeTemp < 1024 Then
                         StrFileSize = StrFileSizeTemp & " bytes"
-                    ElseIf StrFileSizeTemp > 1024 AndAlso StrFileSizeTemp < 1024000 Then
+                    ElseIf StrFileSizeTemp >= 1024 AndAlso StrFileSizeTemp < 1024000 Then
                         StrFileSize = StrFileSizeTemp \ 1024 & " KB (" & StrFileSizeTemp & " bytes)"
-                    ElseIf StrFileSizeTemp > 1024000 AndAlso StrFileSizeTemp < 1024000000 Then
+                    ElseIf StrFileSizeTemp >= 1024000 AndAlso StrFileSizeTemp < 1024000000 Then
                         DblFileSizeMB = StrFileSizeTemp / 1024 / 1024
                         ' The MB text is cut, not rounded, and only when its string form uses "."
                         ' as the decimal separator. Below 100 it keeps two decimals, so 5500000
@@ -119,7 +119,7 @@ Partial Public Class FrmFileBrowser
                         Else
                             StrFileSize = DblFileSizeMB & " MB (" & StrFileSizeTemp & " bytes)"
                         End If
-                    ElseIf StrFileSizeTemp > 1024000000 Then
+                    ElseIf StrFileSizeTemp >= 1024000000 Then
                         DblFileSizeGB = StrFileSizeTemp / 1024 / 1024 / 1024
                         ' The GB text is also cut to two decimals, so 2000000000 bytes (1.8626...)
                         ' shows "1.86 GB".

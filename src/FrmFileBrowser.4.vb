@@ -138,8 +138,8 @@ Partial Public Class FrmFileBrowser
 
                                 If StrDirFil.Contains("\") Then 'StrDirFil is a path with subdirs and maybe files
                                     Dim StrPart1 = StrDirFil.Remove(StrDirFil.IndexOf("\"))
-                                    If TreeView1.Nodes.Item("\").Nodes.ContainsKey(StrPart1) AndAlso TreeView1.Nodes.Item("\").Nodes.Item(StrPart1).ImageKey.Contains("0folder") Then
-                                        TmpTreNodeOld = TreeView1.Nodes.Item("\").Nodes.Item(StrPart1)
+                                    If TreeView1.Nodes.Item("\").Nodes.ContainsKey(StrPart1.Split("~"c)(0)) AndAlso TreeView1.Nodes.Item("\").Nodes.Item(StrPart1.Split("~"c)(0)).ImageKey.Contains("0folder") Then
+                                        TmpTreNodeOld = TreeView1.Nodes.Item("\").Nodes.Item(StrPart1.Split("~"c)(0))
                                     Else
                                         If StrPart1.Contains("~") Then
                                             TmpTreNodeOld = TreeView1.Nodes.Item("\").Nodes.Add(StrPart1.Split("~"c)(0), StrPart1.Split("~"c)(0))

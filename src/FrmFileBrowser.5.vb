@@ -46,7 +46,7 @@ Partial Public Class FrmFileBrowser
                                 If BlnShowProgress Then
                                     BlnShowProgress = False
                                     FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                                    FrmDProgrs.ProgBarFile.Value = loopa * 100 \ LongLenNewFil
+                                    FrmDProgrs.ProgBarFile.Value = loopa * 100 \ (LongLenNewFil + 1)
                                     FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
                                     End Sub))
                                 End If
@@ -58,7 +58,7 @@ Partial Public Class FrmFileBrowser
                             If FileIO.FileSystem.FileExists(TrNodeStampFiles.Tag) Then
                                 Dim FilInfo As FileInfo = FileIO.FileSystem.GetFileInfo(TrNodeStampFiles.Tag)
                                 StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "!" & DestFile.Length & "~" & (DestFile.Length + (FilInfo.Length - 1)) & "~" & FilInfo.CreationTimeUtc & "~" & FilInfo.LastWriteTimeUtc & "~" & FilInfo.Attributes & "|"
-                                Dim SrcFilless As FileStream = New FileStream(TrNodeStampFiles.Tag, FileMode.Open, FileAccess.Read)
+                                Using SrcFilless As FileStream = New FileStream(TrNodeStampFiles.Tag, FileMode.Open, FileAccess.Read) 'Closed also on a cancel or an error
                                 SrcFilless.Position = 0
                                 Dim setdt As Byte
                                 IntCounterPasswrd = (DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length 'Keyed by position, as SubEncrFol does
@@ -91,6 +91,7 @@ Partial Public Class FrmFileBrowser
                                 Next
                                 SrcFilless.Close()
                                 SrcFilless.Dispose()
+                                End Using
                             End If
                         End If
                     End If
@@ -193,6 +194,7 @@ SkipToEnd:
             End Try
             Try
                 DestFile.Close()
+                If DestFile.Name.StartsWith(StrFilePath) Then FileIO.FileSystem.DeleteFile(DestFile.Name) 'The unfinished copy
             Catch
             End Try
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Save File")
@@ -311,9 +313,9 @@ LoadingEnd:     ListView1.Items.Clear()
                 ListView1.Items.Item(0).Focused = True
                 If ListOfSelItemsInLstVw.Count > 0 Then
                     For Each LstViewItem In ListOfSelItemsInLstVw
-                        If ListView1.Items.Contains(LstViewItem) Then ListView1.Items.Item(LstViewItem.Name).Selected = True
+                        If ListView1.Items.ContainsKey(LstViewItem.Name) Then ListView1.Items.Item(LstViewItem.Name).Selected = True
                     Next
-                    If ListView1.Items.Count > StrIdxOfFocLstItm AndAlso ListView1.SelectedItems.Contains(ListView1.Items(StrIdxOfFocLstItm)) Then
+                    If StrIdxOfFocLstItm >= 0 AndAlso ListView1.SelectedItems.Count > StrIdxOfFocLstItm Then
                         ListView1.SelectedItems(StrIdxOfFocLstItm).Focused = True
                         ListView1.SelectedItems(StrIdxOfFocLstItm).EnsureVisible()
                     End If

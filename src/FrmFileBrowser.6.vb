@@ -48,6 +48,7 @@ Partial Public Class FrmFileBrowser
                     Try
                         RchTxtBxPreview.Visible = False
                         PicBxPreview.Visible = True
+                        StrmOutMsg.Position = 0
                         PicBxPreview.Image = Bitmap.FromStream(StrmOutMsg)
                         If PicBxPreview.Image.Size.Width > PicBxPreview.Size.Width Or PicBxPreview.Image.Height > PicBxPreview.Size.Height Then
                             PicBxPreview.SizeMode = PictureBoxSizeMode.Zoom
@@ -97,8 +98,8 @@ Partial Public Class FrmFileBrowser
         Catch ex As Exception
             Invoke(New MethodInvoker(Sub()
             PicBxPreview.SizeMode = PictureBoxSizeMode.Zoom
-            PicBxPreview.Image = PicBxPreview.ErrorImage
             PicBxPreview.Image = Nothing
+            PicBxPreview.Image = PicBxPreview.ErrorImage
             PicBxPreview.Visible = True
             RchTxtBxPreview.Text = Nothing
             RchTxtBxPreview.Visible = False
@@ -142,9 +143,10 @@ Partial Public Class FrmFileBrowser
                     End If
                 Loop
                 With TrNodeLstViewDir
-                    .Nodes.Add(StrNewFolName1, StrNewFolName1).ImageKey = "0folder"
-                    .Nodes(StrNewFolName1).SelectedImageKey = "0folder"
-                    .Nodes(StrNewFolName1).Tag = Now.ToUniversalTime & "~16"
+                    Dim TrNodeNewFol As TreeNode = .Nodes.Add(StrNewFolName1, StrNewFolName1) 'A file's key may be the same text
+                    TrNodeNewFol.ImageKey = "0folder"
+                    TrNodeNewFol.SelectedImageKey = "0folder"
+                    TrNodeNewFol.Tag = Now.ToUniversalTime & "~16"
 
                     StrChangesLog += "> Added a folder named """ & StrNewFolName1 & """ in folder """ & .FullPath & """" & vbNewLine & vbNewLine
                 End With

@@ -56,7 +56,7 @@ Partial Public Class FrmFileBrowser
                                 Dim StrOldPath As String = StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters)
                                 Dim StrNewPath As String = StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters)
                                 Do
-                                    If StrOldPath.Contains(".") Then
+                                    If NodFirstchildNode.Text.Contains(".") Then
                                         StrNewPath = StrOldPath.Remove(StrOldPath.LastIndexOf(".")) & " (" & IntSameNameFileWithNumber & ")" & StrOldPath.Remove(0, StrOldPath.LastIndexOf("."))
                                     Else
                                         StrNewPath = StrOldPath & " (" & IntSameNameFileWithNumber & ")"
@@ -125,7 +125,7 @@ Partial Public Class FrmFileBrowser
                         Dim StrOldPath As String = StrExtrFilePath & "\" & TrNodeToExtr.Text
                         Dim StrNewPath As String = StrExtrFilePath & "\" & TrNodeToExtr.Text & "(1)"
                         Do
-                            If StrOldPath.Contains(".") Then
+                            If TrNodeToExtr.Text.Contains(".") Then
                                 StrNewPath = StrOldPath.Remove(StrOldPath.LastIndexOf(".")) & " (" & IntSameNameFileWithNumber & ")" & StrOldPath.Remove(0, StrOldPath.LastIndexOf("."))
                             Else
                                 StrNewPath = StrOldPath & " (" & IntSameNameFileWithNumber & ")"
@@ -190,7 +190,7 @@ Partial Public Class FrmFileBrowser
                         If BlnShowProgress Then
                             BlnShowProgress = False
                             FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                            FrmDProgrs.ProgBarFile.Value = CInt((I * 100L) \ BytNumLoop)
+                            FrmDProgrs.ProgBarFile.Value = CInt((I * 100L) \ (BytNumLoop + 1))
                             FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
                             End Sub))
                         End If
@@ -214,6 +214,7 @@ Partial Public Class FrmFileBrowser
             FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 100%"
             End Sub))
         Catch ex As Exception
+            If FilSys IsNot Nothing Then FilSys.Close()
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Extract File")
         End Try
     End Sub
@@ -224,11 +225,13 @@ Partial Public Class FrmFileBrowser
             For Each StrFilC As String In StrsFilesList
                 If My.Computer.FileSystem.FileExists(StrFilC) Then
                     'code of the add file in Add file function not its sub
-                    If TrNodSaveIn.Nodes.ContainsKey("file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name) Then
+                    Dim StrKey As String = "file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name 'A file added before the save is keyed "new file "
+                    If TrNodSaveIn.Nodes.ContainsKey("new " & StrKey) Then StrKey = "new " & StrKey
+                    If TrNodSaveIn.Nodes.ContainsKey(StrKey) Then
                         'dialog
                         If StrFileNameDlg = "" Then
-                            DlgFileOverwrite.TxtBxMsg.Text = "# File Already Exist: " & TrNodSaveIn.Nodes.Item("file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name).FullPath
-                            Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(TrNodSaveIn.Nodes.Item("file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name).Tag.ToString.Split("~"c)(1)) - CDbl(TrNodSaveIn.Nodes.Item("file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name).Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & TrNodSaveIn.Nodes.Item("file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name).Tag.Split("~")(2)) : Catch ex As Exception : End Try
+                            DlgFileOverwrite.TxtBxMsg.Text = "# File Already Exist: " & TrNodSaveIn.Nodes.Item(StrKey).FullPath
+                            Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(TrNodSaveIn.Nodes.Item(StrKey).Tag.ToString.Split("~"c)(1)) - CDbl(TrNodSaveIn.Nodes.Item(StrKey).Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & TrNodSaveIn.Nodes.Item(StrKey).Tag.Split("~")(2)) : Catch ex As Exception : End Try
                             Dim FILVar As FileInfo = My.Computer.FileSystem.GetFileInfo(StrFilC)
                             DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & vbCrLf & "# File Adding: " & StrFilC)
                             DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FILVar.Length & " | Date Created: " & FILVar.CreationTime)
@@ -238,7 +241,7 @@ Partial Public Class FrmFileBrowser
                         If StrFileNameDlg = "overwrite" Or StrFileNameDlg = "overwriteall" Then
                             If StrFileNameDlg = "overwrite" Then StrFileNameDlg = ""
                             StrChangesLog &= "> Added (Overwrite) a file named """ & My.Computer.FileSystem.GetFileInfo(StrFilC).Name & """ in folder """ & TrNodSaveIn.FullPath & """" & vbCrLf & vbCrLf
-                            TrNodSaveIn.Nodes.Item("file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name).Name = "new file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name
+                            TrNodSaveIn.Nodes.Item(StrKey).Name = "new file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name
                             TrNodSaveIn.Nodes.Item("new file " & My.Computer.FileSystem.GetFileInfo(StrFilC).Name).Tag = StrFilC
                         ElseIf StrFileNameDlg = "rename" Or StrFileNameDlg = "renameall" Then
                             If StrFileNameDlg = "rename" Then StrFileNameDlg = ""
@@ -252,7 +255,7 @@ Partial Public Class FrmFileBrowser
                                 Else
                                     StrNewName = StrOldName & " (" & IntSameNameFileWithNumber & ")"
                                 End If
-                                If TrNodSaveIn.Nodes.ContainsKey("file " & StrNewName) = False Then Exit Do Else IntSameNameFileWithNumber += 1
+                                If TrNodSaveIn.Nodes.ContainsKey("file " & StrNewName) = False AndAlso TrNodSaveIn.Nodes.ContainsKey("new file " & StrNewName) = False Then Exit Do Else IntSameNameFileWithNumber += 1
                             Loop
                             'the end
                             StrChangesLog &= "> Added a file named """ & StrNewName & """ in folder """ & TrNodSaveIn.FullPath & """" & vbCrLf & vbCrLf

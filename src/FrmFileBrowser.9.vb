@@ -61,7 +61,7 @@ Partial Public Class FrmFileBrowser
 
                     ' For example, StrPathIn "C:\A" and StrDir "C:\A\B\C" give the parts "B" and
                     ' "C".
-                    ArrSplitPath.AddRange(StrDir.Remove(0, StrPathIn.Length + 1).Split("\"c, Path.DirectorySeparatorChar))
+                    ArrSplitPath.AddRange(StrDir.Remove(0, StrPathIn.Length).TrimStart("\"c, Path.DirectorySeparatorChar).Split("\"c, Path.DirectorySeparatorChar))
                     For IntEach As Integer = 0 To ArrSplitPath.Count - 1
                         If String.IsNullOrEmpty(ArrSplitPath.Item(IntEach)) = False Then
                             ' Parts that already have a node are only descended into. Missing ones
@@ -104,7 +104,7 @@ Partial Public Class FrmFileBrowser
     ''' <summary>
     ''' Calculates the total size of all files.
     ''' </summary>
-    Private Function FnCalcFileSize() As Integer
+    Private Function FnCalcFileSize() As Long
         Dim IntLenghts As Long = 0
 
         Try
@@ -140,9 +140,7 @@ Partial Public Class FrmFileBrowser
         Catch ex As Exception
             MsgBox(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "Error: Calculate File Size")
         End Try
-        ' This is outside the Try, so a total above Integer.MaxValue throws OverflowException
-        ' here.
-        Return CInt(IntLenghts)
+        Return IntLenghts
     End Function
 
     ''' <summary>
