@@ -31,6 +31,7 @@ Partial Public Class FrmFileBrowser
                 End If
                 If TrNodeDest IsNot Nothing Then
                     For Each loopNode As TreeNode In ArrTrNodPasteColl
+                        If BlnCut AndAlso (TrNodeDest Is loopNode OrElse TrNodeDest.FullPath.StartsWith(loopNode.FullPath & TreeView1.PathSeparator)) Then MsgBox("The destination folder is inside the folder """ & loopNode.Text & """ being moved") : Continue For
                         ' Folders are keyed by their plain text and files by "file " plus their
                         ' text, so a folder and a file with the same name can sit side by side.
                         ' Every ContainsKey check below must use the matching form.
@@ -248,7 +249,7 @@ Partial Public Class FrmFileBrowser
                 e.Node.BeginEdit()
             ElseIf MsgBox("Do you want to rename the item?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 If e.Node.ImageKey.Contains("0folder") Then
-                    If e.Node.Parent.Nodes.ContainsKey(e.Label) Then
+                    If e.Node.Parent.Nodes.ContainsKey(e.Label) AndAlso e.Node.Parent.Nodes(e.Label) IsNot e.Node Then
                         MsgBox("Destination Folder already contains a Folder with same name")
                         e.CancelEdit = True
                     Else
@@ -262,7 +263,7 @@ Partial Public Class FrmFileBrowser
                         SubPrepSave()
                     End If
                 Else
-                    If e.Node.Parent.Nodes.ContainsKey("file " & e.Label) Then
+                    If e.Node.Parent.Nodes.ContainsKey("file " & e.Label) AndAlso e.Node.Parent.Nodes("file " & e.Label) IsNot e.Node Then
                         MsgBox("Destination Folder already contains a File with same name")
                         e.CancelEdit = True
                     Else

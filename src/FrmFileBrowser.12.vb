@@ -37,6 +37,7 @@ Partial Public Class FrmFileBrowser
                                 TmpTrNSDbMrgCkr = DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).Nodes(0)
 
                                 For TmpFrNxtNodCnt As Integer = 1 To DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).GetNodeCount(True)
+                                    If TmpTrNSDbMrgCkr Is Nothing Then Exit For 'The walk left the last folder of the tree
                                     'Check for True Next Nodes
                                     If Object.Equals(TmpTrNSDbMrgCkr, TmpTrNSDbMrgCkr.Parent.LastNode) Then
                                         TmpTrNSDbMrgCkr = TmpTrNSDbMrgCkr.Parent.NextNode
@@ -96,7 +97,7 @@ Partial Public Class FrmFileBrowser
                                         StrNewName = e.Label.Remove(e.Label.LastIndexOf("."))
                                     End If
                                 Else
-                                    StrNewName = e.Label + li.Text.Remove(0, li.Text.LastIndexOf("."))
+                                    StrNewName = e.Label + If(li.Text.Contains("."), li.Text.Remove(0, li.Text.LastIndexOf(".")), "")
                                 End If
 
                                 'Evaluating Duplicate File Name
@@ -111,7 +112,7 @@ Partial Public Class FrmFileBrowser
                                             StrNewName = e.Label.Remove(e.Label.LastIndexOf(".")) + " (" + CStr(TmpCntr2) + ")"
                                         End If
                                     Else
-                                        StrNewName = e.Label + " (" + CStr(TmpCntr2) + ")" + li.Text.Remove(0, li.Text.LastIndexOf("."))
+                                        StrNewName = e.Label + " (" + CStr(TmpCntr2) + ")" + If(li.Text.Contains("."), li.Text.Remove(0, li.Text.LastIndexOf(".")), "")
                                     End If
                                     TmpCntr2 += 1
                                 Loop
@@ -131,11 +132,11 @@ Partial Public Class FrmFileBrowser
                     ElseIf LstViewSearch.SelectedItems.Count = 1 Then 'If Single Item is Renameed
                         If DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).ImageKey.Contains("0folder") Then 'If folder is being RenamED
                             'Checking for duplicate
-                            If DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.Nodes.ContainsKey(e.Label) Then
+                            If DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.Nodes.ContainsKey(e.Label) AndAlso DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.Nodes(e.Label) IsNot ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name) Then
                                 MsgBox("Destination Folder already contains a Folder with same name")
                                 e.CancelEdit = True 'Cancel Edit event
                             Else
-                                If CmbBxDirList.Items.Contains(CmbBxDirList.Items.IndexOf(DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.FullPath + "\" + LstViewSearch.Items(e.Item).Text)) Then
+                                If CmbBxDirList.Items.Contains(DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.FullPath + "\" + LstViewSearch.Items(e.Item).Text) Then
                                     CmbBxDirList.Items.Item(CmbBxDirList.Items.IndexOf(DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.FullPath + "\" + LstViewSearch.Items(e.Item).Text)) = DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.FullPath + "\" + e.Label
                                 End If
                                 StrChangesLog = StrChangesLog + "> Rename folder """ + LstViewSearch.Items(e.Item).Text + """ to """ + e.Label + """ in folder """ + DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.FullPath + """" + vbNewLine + vbNewLine
@@ -145,7 +146,7 @@ Partial Public Class FrmFileBrowser
                             End If
                         Else 'If file is being Renameed
                             'Checking for duplicate
-                            If LstViewSearch.Items.ContainsKey("file " + e.Label) Then
+                            If DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.Nodes.ContainsKey("file " + e.Label) AndAlso DirectCast(ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name), TreeNode).Parent.Nodes("file " + e.Label) IsNot ArrTrNodSrchColl.Item(LstViewSearch.Items.Item(e.Item).Name) Then
                                 MsgBox("Destination Folder already contains a File with same name")
                                 e.CancelEdit = True 'Cancel Edit event
                             Else
@@ -255,6 +256,7 @@ Partial Public Class FrmFileBrowser
             'Checking if Item exists at with Y point location
             If PntMNodAtLoc IsNot Nothing Then
                 If LastDropItm Is Nothing Then 'Checking if Items point is changing
+                    LstViewOver.SelectedIndices.Clear() 'The drop target is the only selection
                     PntMNodAtLoc.Selected = True
                     LastDropItm = PntMNodAtLoc
                 Else

@@ -30,6 +30,10 @@ Public Class EditTests
         Dim added As String = Path.Combine(src, "added")
         Directory.CreateDirectory(Path.Combine(added, "inner"))
         File.WriteAllText(Path.Combine(added, "inner", "deep.txt"), "deep")
+        Directory.CreateDirectory(Path.Combine(src, "other"))
+        File.WriteAllText(Path.Combine(src, "other", "two.txt"), "other two")
+        Directory.CreateDirectory(Path.Combine(src, "more", "inner2"))
+        File.WriteAllText(Path.Combine(src, "more", "inner2", "x.txt"), "x")
         Dim dest As String = Nothing
         RunSta(Sub()
                    Dim browser As FrmFileBrowser = OpenFol(archive)
@@ -42,8 +46,15 @@ Public Class EditTests
                    Msg("The folder will be added and changes will be saved", "Yes")
                    browser.BtnAddFol.PerformClick()
                    WaitSaved(browser)
+                   SelectItem(browser, "a.txt")
+                   Dim target As Drawing.Rectangle = Item(browser, "sub").Bounds
+                   CallPrivate(browser, "LstViewSearch_DragOver", browser.ListView1, Drop(browser.ListView1, New Drawing.Point(target.X + 2, target.Y + 2), Path.Combine(src, "two.txt")))
+                   Assert.Equal({"sub"}, browser.ListView1.SelectedItems.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+                   ' Two files of one name in one drop, and a folder path that ends with a separator
                    Msg("Droped files/folders will be added", "Yes")
-                   CallPrivate(browser, "ListView1_DragDrop", browser.ListView1, Drop(browser.ListView1, New Drawing.Point(5, browser.ListView1.Height - 5), Path.Combine(src, "two.txt")))
+                   Answer(Of DlgFileOverwrite)(Sub(f) f.BtnRen.PerformClick())
+                   CallPrivate(browser, "ListView1_DragDrop", browser.ListView1, Drop(browser.ListView1, New Drawing.Point(5, browser.ListView1.Height - 5), Path.Combine(src, "two.txt"), Path.Combine(src, "other", "two.txt"), Path.Combine(src, "more") & Path.DirectorySeparatorChar))
+                   WaitForSteps()
                    WaitSaved(browser)
                    browser.CombBoxView.SelectedItem = "TreeView"
                    Dim subNode As TreeNode = NodeAt(browser, "fol\sub")
@@ -53,13 +64,16 @@ Public Class EditTests
                    WaitSaved(browser)
                    browser.Close()
                    Dim reopened As FrmFileBrowser = OpenArchive(archive, "pw12")
-                   Assert.Equal({"a.txt", "added", "one.txt", "p.png", "r.rtf", "sub", "two.txt"}, Names(reopened, "fol"))
+                   Assert.Equal({"a.txt", "added", "more", "one.txt", "p.png", "r.rtf", "sub", "two (1).txt", "two.txt"}, Names(reopened, "fol"))
                    Assert.Equal({"inner"}, Names(reopened, "fol\added"))
+                   Assert.Equal({"inner2"}, Names(reopened, "fol\more"))
                    Assert.Equal({"three.txt", "y.txt"}, Names(reopened, "fol\sub"))
                    dest = ExtractAll(reopened)
                End Sub)
         Assert.Equal("one", File.ReadAllText(Path.Combine(dest, "fol", "one.txt")))
         Assert.Equal("two two", File.ReadAllText(Path.Combine(dest, "fol", "two.txt")))
+        Assert.Equal("other two", File.ReadAllText(Path.Combine(dest, "fol", "two (1).txt")))
+        Assert.Equal("x", File.ReadAllText(Path.Combine(dest, "fol", "more", "inner2", "x.txt")))
         Assert.Equal("three", File.ReadAllText(Path.Combine(dest, "fol", "sub", "three.txt")))
         Assert.Equal("deep", File.ReadAllText(Path.Combine(dest, "fol", "added", "inner", "deep.txt")))
         Assert.Equal("alpha text", File.ReadAllText(Path.Combine(dest, "fol", "a.txt")))
@@ -181,6 +195,68 @@ Public Class EditTests
                    Save(browser)
                    browser.Close()
                    Assert.Equal({"z.txt"}, Names(OpenArchive(archive, "pw12"), "fol\sub"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RenamesInSearchResultsCheckTheItemsOwnFolder()
+        Dim archive As String = SampleArchive()
+        RunSta(Sub()
+                   Dim browser As FrmFileBrowser = OpenFol(archive)
+                   Dim search = Sub(text As String)
+                                    Answer(Of FrmSearch)(Sub(f)
+                                                             f.TxtBxSearch.Text = text
+                                                             f.RdBtnSrchAll.Checked = True
+                                                             f.BtnSearch.PerformClick()
+                                                         End Sub)
+                                    browser.BtnSearch.PerformClick()
+                                    For Each found As ListViewItem In browser.LstViewSearch.Items
+                                        found.Selected = True
+                                    Next
+                                End Sub
+                   Dim rename = Sub(label As String)
+                                    CallPrivate(browser, "LstViewSearch_AfterLabelEdit", browser.LstViewSearch, New LabelEditEventArgs(browser.LstViewSearch.SelectedIndices(0), label))
+                                    WaitForSteps()
+                                End Sub
+                   search("a.txt")
+                   Msg("Do you want to Rename the File(s)?", "Yes")
+                   Msg("Destination Folder already contains a File with same name")
+                   rename("r.rtf")
+                   search("sub")
+                   Msg("Do you want to Rename the File(s)?", "Yes")
+                   rename("sub2")
+                   Assert.Contains("\\fol\sub2", browser.CmbBxDirList.Items.Cast(Of String))
+                   Assert.DoesNotContain("\\fol\sub", browser.CmbBxDirList.Items.Cast(Of String))
+                   ' Many at once: a folder that is the last in its parent, and a file with no extension
+                   search("a.txt")
+                   Msg("Do you want to Rename the File(s)?", "Yes")
+                   rename("af")
+                   search("f")
+                   Msg("Do you want to Rename the File(s)?", "Yes")
+                   rename("g")
+                   Assert.Equal({"g"}, Names(browser, ""))
+                   Assert.Equal({"g", "g.rtf", "p.png", "sub2"}, Names(browser, "g").OrderBy(Function(n) n).ToArray())
+                   Assert.DoesNotContain(Messages, Function(m) m.Contains("Error"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewFolderAndPasteLeaveTheItemsThereAsTheyAre()
+        Dim archive As String = SampleArchive()
+        RunSta(Sub()
+                   Dim browser As FrmFileBrowser = OpenFol(archive)
+                   ' A folder may be named as a file is keyed: "file " and the file's name
+                   Input("file a.txt")
+                   browser.BtnNewFol.PerformClick()
+                   Assert.Equal("0folder", NodeAt(browser, "fol\file a.txt").ImageKey)
+                   Assert.Equal(5, CStr(NodeAt(browser, "fol\a.txt").Tag).Split("~"c).Length)
+                   browser.CombBoxView.SelectedItem = "TreeView"
+                   browser.TreeView1.SelectedNode = NodeAt(browser, "fol\sub")
+                   browser.MenuItmCut.PerformClick()
+                   Msg("The destination folder is inside the folder ""sub"" being moved")
+                   browser.MenuItmPaste.PerformClick()
+                   WaitForSteps()
+                   Assert.Equal({"y.txt"}, Names(browser, "fol\sub"))
                End Sub)
     End Sub
 
