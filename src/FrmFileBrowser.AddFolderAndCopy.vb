@@ -2,13 +2,6 @@ Imports System.IO
 Partial Public Class FrmFileBrowser
     Inherits System.Windows.Forms.Form
 
-#Region "Form Variables"
-    ''' <summary>
-    ''' Variables for the FrmFileBrowser Form
-    ''' </summary>
-
-#End Region
-
 #Region "Form Functions & Subs"
 
     ''' <summary>

@@ -7,7 +7,7 @@ Partial Public Class FrmFileBrowser
             If BlnPaste Then
                 Dim i As Integer
                 Dim StrAction, StrItmName, StrNewName, StrPaste As String
-                Dim TrNodeDest, TrNodePaste, TrNodePasteNew As TreeNode
+                Dim TrNodeDest, TrNodePasteNew As TreeNode
                 StrPaste = ""
                 If Not BlnCut Then
                     StrAction = "Copied"
