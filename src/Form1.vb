@@ -15,7 +15,7 @@ Public Class Form1
     Public IntFolderSize As Long = 0
     Public IntFilesCount As Integer = 0
     Public SrcFil As FileStream
-    Public TmpByt As FileStream 'This is required in order to cancel the process 
+    Public DestFile As FileStream 'This is required in order to cancel the process 
     Dim FrmDProgrs As New FrmProgrs()
     Dim BlnChkProgress As Boolean = False
     Public ThrEnc As Threading.Thread   'This is for encryption thread
@@ -32,7 +32,7 @@ Public Class Form1
             Dim tmpstr As String
             Dim tmplink As String
             Dim tmpver As String
-            Dim tmpache As String
+            Dim tmpvertxt As String
             If FileIO.FileSystem.FileExists(My.Computer.FileSystem.SpecialDirectories.Temp & "\simple_file_encryption.txt") Then
                 FileIO.FileSystem.DeleteFile(My.Computer.FileSystem.SpecialDirectories.Temp & "\simple_file_encryption.txt")
             End If
@@ -42,9 +42,9 @@ Public Class Form1
                 tmpver = tmpstr.Remove(tmpstr.IndexOf("="))
                 If CInt(tmpver) > My.Application.Info.Version.Major Then
                     tmpstr = tmpstr.Remove(0, tmpstr.IndexOf("=") + 1)
-                    tmpache = tmpstr.Remove(tmpstr.IndexOf("="))
+                    tmpvertxt = tmpstr.Remove(tmpstr.IndexOf("="))
                     tmplink = tmpstr.Remove(0, tmpstr.LastIndexOf("=") + 1)
-                    If MsgBox("New Version Available (" & tmpache & ")" & vbCrLf & vbCrLf _
+                    If MsgBox("New Version Available (" & tmpvertxt & ")" & vbCrLf & vbCrLf _
                               & "You can download it from:" & vbCrLf & tmplink & vbCrLf & vbCrLf _
                               & "Do you want to open link in your default browser?", vbYesNoCancel) = vbYes Then
                         Process.Start(tmplink)
@@ -61,7 +61,7 @@ Public Class Form1
         Exit Sub
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnEnc.Click
+    Private Sub BtnEnc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnEnc.Click
         Try
             StrPasswrd = ""
             StrMsg = ""
@@ -174,31 +174,31 @@ Public Class Form1
             FrmDProgrs.Invoke(New MethodInvoker(AddressOf FrmDProgrs.Show)) 'Shown by the thread that owns it
             SrcFil = New FileStream(StrFilePath, FileMode.Open, FileAccess.Read)
             Dim PassCounter As Integer = 0
-            TmpByt = New FileStream(StrSavePath, FileMode.Append)
+            DestFile = New FileStream(StrSavePath, FileMode.Append)
             Dim Rndm As New Random()
             Dim RndmNo As Integer = Rndm.Next(0, 254 - StrMsg.Length) 'Byte 1 below must stay within 255
-            TmpByt.WriteByte(CType(RndmNo + StrMsg.Length + 1, Byte)) 'Byte 1
-            TmpByt.WriteByte(CType(RndmNo, Byte)) 'Byte 2
+            DestFile.WriteByte(CType(RndmNo + StrMsg.Length + 1, Byte)) 'Byte 1
+            DestFile.WriteByte(CType(RndmNo, Byte)) 'Byte 2
             For Counter As Integer = 1 To RndmNo
-                TmpByt.WriteByte(CType(Rndm.Next(0, 254), Byte)) 'Random bytes
+                DestFile.WriteByte(CType(Rndm.Next(0, 254), Byte)) 'Random bytes
             Next
             For Each tmpchr As Char In StrMsg   'Store the message
                 If Asc(tmpchr) + RndmNo > 255 Then
-                    TmpByt.WriteByte(CType(Asc(tmpchr) + RndmNo - 256, Byte))
+                    DestFile.WriteByte(CType(Asc(tmpchr) + RndmNo - 256, Byte))
                 Else
-                    TmpByt.WriteByte(CType(Asc(tmpchr) + RndmNo, Byte))
+                    DestFile.WriteByte(CType(Asc(tmpchr) + RndmNo, Byte))
                 End If
             Next
             For LongCounter As Long = 0 To SrcFil.Length - 1 'Start
                 SrcByt = CType(SrcFil.ReadByte, Byte)
                 If SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo > 255 Then
                     If SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 > 255 Then
-                        TmpByt.WriteByte(CType(SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 - 256, Byte))
+                        DestFile.WriteByte(CType(SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 - 256, Byte))
                     Else
-                        TmpByt.WriteByte(CType(SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256, Byte))
+                        DestFile.WriteByte(CType(SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256, Byte))
                     End If
                 Else
-                    TmpByt.WriteByte(CType(SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo, Byte))
+                    DestFile.WriteByte(CType(SrcByt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo, Byte))
                 End If
                 If PassCounter >= StrPasswrd.Length - 1 Then
                     PassCounter = 0
@@ -218,7 +218,7 @@ Public Class Form1
             TmrProgress.Stop()
             BlnChkProgress = False
             SrcFil.Close()
-            TmpByt.Close()
+            DestFile.Close()
             StrPasswrd = ""
             StrMsg = ""
             FrmDProgrs.BoolAllowExit = True
@@ -242,7 +242,7 @@ Public Class Form1
             FrmDProgrs.LblWait.ForeColor = System.Drawing.Color.Red
             Try
                 SrcFil.Close()
-                TmpByt.Close()
+                DestFile.Close()
             Catch exp As Exception
             End Try
             BlnChkProgress = False
@@ -352,17 +352,17 @@ Public Class Form1
             For Counter As Long = SrcFil.Position To MsgCount
                 SrcFil.ReadByte()
             Next
-            TmpByt = New FileStream(StrSavePath, FileMode.Append)
+            DestFile = New FileStream(StrSavePath, FileMode.Append)
             For LongCounter As Long = SrcFil.Position To SrcFil.Length - 1
                 SrcByt = CType(SrcFil.ReadByte, Byte)
                 If SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo < 0 Then
                     If SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo + 256 < 0 Then
-                        TmpByt.WriteByte(CType(SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo + 256 + 256, Byte))
+                        DestFile.WriteByte(CType(SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo + 256 + 256, Byte))
                     Else
-                        TmpByt.WriteByte(CType(SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo + 256, Byte))
+                        DestFile.WriteByte(CType(SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo + 256, Byte))
                     End If
                 Else
-                    TmpByt.WriteByte(CType(SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo, Byte))
+                    DestFile.WriteByte(CType(SrcByt - Asc(StrPasswrd.Chars(PassCounter)) - RandomNo, Byte))
                 End If
                 If PassCounter >= StrPasswrd.Length - 1 Then
                     PassCounter = 0
@@ -373,7 +373,7 @@ Public Class Form1
                 If BlnChkProgress Then
                     'Update Progress bar and Label after 2 seconds
                     FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                    FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / SrcFil.Length), Integer)
+                    FrmDProgrs.ProgBar1.Value = CType(((DestFile.Length * 100) / SrcFil.Length), Integer)
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "%"
                     End Sub))
                     BlnChkProgress = False
@@ -382,7 +382,7 @@ Public Class Form1
             TmrProgress.Stop()
             BlnChkProgress = False
             SrcFil.Close()
-            TmpByt.Close()
+            DestFile.Close()
             If BlnOpnFil And Not BlnCancelProcess Then Process.Start(StrSavePath)
             FrmDProgrs.BoolAllowExit = True
             StrPasswrd = ""
@@ -407,7 +407,7 @@ Public Class Form1
             FrmDProgrs.LblWait.ForeColor = System.Drawing.Color.Red
             Try
                 SrcFil.Close()
-                TmpByt.Close()
+                DestFile.Close()
             Catch exp As Exception
             End Try
             TmrExit.Stop()
@@ -416,7 +416,7 @@ Public Class Form1
         Exit Sub
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnDecr.Click
+    Private Sub BtnDecr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnDecr.Click
         Try
             StrPasswrd = ""
             StrMsg = ""
@@ -438,7 +438,7 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Text = My.Application.Info.Title.ToString
+            Me.Text = My.Application.Info.Title
             CheckForIllegalCrossThreadCalls = False
             FrmDProgrs.Show()
             FrmDProgrs.Hide()
@@ -474,16 +474,16 @@ Public Class Form1
                     If FileIO.FileSystem.FileExists(My.Application.CommandLineArgs(1) & ".snkef") Then
                         Dim Counter As Integer = 0
                         Dim dirnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).DirectoryName & "\"
-                        Dim drnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).Name
+                        Dim filnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).Name
                         Do
-                            If FileIO.FileSystem.FileExists(dirnm & "(" & Counter & ") " & drnm & ".snkef") Then
+                            If FileIO.FileSystem.FileExists(dirnm & "(" & Counter & ") " & filnm & ".snkef") Then
                                 Counter = Counter + 1
                             Else
                                 Exit Do
                             End If
                         Loop
                         StrFilePath = My.Application.CommandLineArgs(1)
-                        StrSavePath = dirnm & "(" & Counter & ") " & drnm
+                        StrSavePath = dirnm & "(" & Counter & ") " & filnm
                         SubPrepEncr()
                     Else
                         StrFilePath = My.Application.CommandLineArgs(1)
@@ -501,17 +501,17 @@ Public Class Form1
                         If FileIO.FileSystem.FileExists(My.Application.CommandLineArgs(1).Remove(My.Application.CommandLineArgs(1).LastIndexOf("."))) Then
                             Dim Counter As Integer = 0
                             Dim dirnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).DirectoryName & "\"
-                            Dim drnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).Name
-                            drnm = drnm.Remove(drnm.LastIndexOf("."))
+                            Dim filnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).Name
+                            filnm = filnm.Remove(filnm.LastIndexOf("."))
                             Do
-                                If FileIO.FileSystem.FileExists(dirnm & "(Decrypted " & Counter & ") " & drnm) Then
+                                If FileIO.FileSystem.FileExists(dirnm & "(Decrypted " & Counter & ") " & filnm) Then
                                     Counter = Counter + 1
                                 Else
                                     Exit Do
                                 End If
                             Loop
                             StrFilePath = My.Application.CommandLineArgs(1)
-                            StrSavePath = dirnm & "(Decrypted " & Counter & ") " & drnm
+                            StrSavePath = dirnm & "(Decrypted " & Counter & ") " & filnm
                             SubPrepDecr()
                         Else
                             StrFilePath = My.Application.CommandLineArgs(1)
@@ -521,16 +521,16 @@ Public Class Form1
                     Else
                         Dim Counter As Integer = 0
                         Dim dirnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).DirectoryName & "\"
-                        Dim drnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).Name
+                        Dim filnm As String = FileIO.FileSystem.GetFileInfo(My.Application.CommandLineArgs(1)).Name
                         Do
-                            If FileIO.FileSystem.FileExists(dirnm & "(Decrypted " & Counter & ") " & drnm) Then
+                            If FileIO.FileSystem.FileExists(dirnm & "(Decrypted " & Counter & ") " & filnm) Then
                                 Counter = Counter + 1
                             Else
                                 Exit Do
                             End If
                         Loop
                         StrFilePath = My.Application.CommandLineArgs(1)
-                        StrSavePath = dirnm & "(Decrypted " & Counter & ") " & drnm
+                        StrSavePath = dirnm & "(Decrypted " & Counter & ") " & filnm
                         SubPrepDecr()
                     End If
                 Else
@@ -757,19 +757,19 @@ Public Class Form1
             FrmDProgrs.StrSender = "main"
             FrmDProgrs.Invoke(New MethodInvoker(AddressOf FrmDProgrs.Show)) 'Shown by the thread that owns it
             Dim PassCounter As Integer = 0
-            TmpByt = New FileStream(StrSavePath, FileMode.Append)
+            DestFile = New FileStream(StrSavePath, FileMode.Append)
             Dim Rndm As New Random()
             Dim RndmNo As Integer = Rndm.Next(0, 254 - StrMsg.Length) 'Byte 1 below must stay within 255
-            TmpByt.WriteByte(CType(RndmNo + StrMsg.Length + 1, Byte)) 'Byte 1
-            TmpByt.WriteByte(CType(RndmNo, Byte)) 'Byte 2
+            DestFile.WriteByte(CType(RndmNo + StrMsg.Length + 1, Byte)) 'Byte 1
+            DestFile.WriteByte(CType(RndmNo, Byte)) 'Byte 2
             For Counter As Integer = 1 To RndmNo
-                TmpByt.WriteByte(CType(Rndm.Next(0, 254), Byte)) 'Random bytes
+                DestFile.WriteByte(CType(Rndm.Next(0, 254), Byte)) 'Random bytes
             Next
             For Each tmpchr As Char In StrMsg   'Store the message
                 If Asc(tmpchr) + RndmNo > 255 Then
-                    TmpByt.WriteByte(CType(Asc(tmpchr) + RndmNo - 256, Byte))
+                    DestFile.WriteByte(CType(Asc(tmpchr) + RndmNo - 256, Byte))
                 Else
-                    TmpByt.WriteByte(CType(Asc(tmpchr) + RndmNo, Byte))
+                    DestFile.WriteByte(CType(Asc(tmpchr) + RndmNo, Byte))
                 End If
             Next
             Dim FileCount As Integer = 0
@@ -784,7 +784,7 @@ Public Class Form1
                 Head &= Fl.Remove(0, HeadLen).Replace(Path.DirectorySeparatorChar, "\"c) & "~" & FileIO.FileSystem.GetDirectoryInfo(Fl).CreationTimeUtc & "~" & CType(FileIO.FileSystem.GetDirectoryInfo(Fl).Attributes, Integer) & "|"
             Next
             'Calculating and storing the folder Length/Size at a Temp location, then adding them to the folder size and then writing to the encrypted file
-            IntFolderSize += TmpByt.Length + 10
+            IntFolderSize += DestFile.Length + 10
             'Creating File Name Header for files: FilePath-1!StartPos-1~EndPos-1~FileCreationTime-1~FileLastWriteTime-1~FileAttributes-1|FilePath-2!StartPos-2~EndPos-2~FileCreationTime-2~FileLastWriteTime-2~FileAttributes-2|
             For Each Fl As String In FileIO.FileSystem.GetFiles(StrFolPath, FileIO.SearchOption.SearchAllSubDirectories)
                 FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
@@ -793,20 +793,20 @@ Public Class Form1
                 FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & "0" & "%"
                 End Sub))
                 SrcFil = New FileStream(Fl, FileMode.Open, FileAccess.Read, FileShare.Read)
-                Dim LenStr As Long = TmpByt.Length + SrcFil.Length - 1
+                Dim LenStr As Long = DestFile.Length + SrcFil.Length - 1
                 With FileIO.FileSystem.GetFileInfo(Fl)
-                    Head &= Fl.Remove(0, HeadLen).Replace(Path.DirectorySeparatorChar, "\"c) & "!" & TmpByt.Length & "~" & LenStr & "~" & .CreationTimeUtc & "~" & .LastWriteTimeUtc & "~" & CType(.Attributes, Integer) & "|"
+                    Head &= Fl.Remove(0, HeadLen).Replace(Path.DirectorySeparatorChar, "\"c) & "!" & DestFile.Length & "~" & LenStr & "~" & .CreationTimeUtc & "~" & .LastWriteTimeUtc & "~" & CType(.Attributes, Integer) & "|"
                 End With
                 For SrcLng = 0 To SrcFil.Length - 1
                     Byt = CType(SrcFil.ReadByte, Byte)
                     If Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo > 255 Then
                         If Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 > 255 Then
-                            TmpByt.WriteByte(CType(Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 - 256, Byte))
+                            DestFile.WriteByte(CType(Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 - 256, Byte))
                         Else
-                            TmpByt.WriteByte(CType(Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256, Byte))
+                            DestFile.WriteByte(CType(Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256, Byte))
                         End If
                     Else
-                        TmpByt.WriteByte(CType(Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo, Byte))
+                        DestFile.WriteByte(CType(Byt + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo, Byte))
                     End If
                     If PassCounter >= StrPasswrd.Length - 1 Then
                         PassCounter = 0
@@ -819,10 +819,10 @@ Public Class Form1
                     If BlnChkProgress Then
                         BlnChkProgress = False
                         FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                        If ((TmpByt.Length * 100) / IntFolderSize) > 100 Then
+                        If ((DestFile.Length * 100) / IntFolderSize) > 100 Then
                             FrmDProgrs.ProgBar1.Value = 100
                         Else
-                            FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / IntFolderSize), Integer)
+                            FrmDProgrs.ProgBar1.Value = CType(((DestFile.Length * 100) / IntFolderSize), Integer)
                         End If
                         FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & FileCount & "/" & IntFilesCount & ")"
                         FrmDProgrs.ProgBarFile.Value = CType(((SrcLng * 100) / SrcFil.Length), Integer)
@@ -832,10 +832,10 @@ Public Class Form1
                 Next
                 FileCount += 1
                 FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                If ((TmpByt.Length * 100) / IntFolderSize) > 100 Then
+                If ((DestFile.Length * 100) / IntFolderSize) > 100 Then
                     FrmDProgrs.ProgBar1.Value = 100
                 Else
-                    FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / IntFolderSize), Integer)
+                    FrmDProgrs.ProgBar1.Value = CType(((DestFile.Length * 100) / IntFolderSize), Integer)
                 End If
                 FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & FileCount & "/" & IntFilesCount & ")"
                 FrmDProgrs.ProgBarFile.Value = 100
@@ -844,16 +844,16 @@ Public Class Form1
                 SrcFil.Close()
             Next
             'Encrypting and saving the header file into the encrypted file
-            Head &= ">" & TmpByt.Length
+            Head &= ">" & DestFile.Length
             For Counter As Integer = 0 To Head.Length - 1
                 If Asc(Head(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo > 255 Then
                     If Asc(Head(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 > 255 Then
-                        TmpByt.WriteByte(CType(Asc(Head.Chars(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 - 256, Byte))
+                        DestFile.WriteByte(CType(Asc(Head.Chars(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256 - 256, Byte))
                     Else
-                        TmpByt.WriteByte(CType(Asc(Head.Chars(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256, Byte))
+                        DestFile.WriteByte(CType(Asc(Head.Chars(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo - 256, Byte))
                     End If
                 Else
-                    TmpByt.WriteByte(CType(Asc(Head.Chars(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo, Byte))
+                    DestFile.WriteByte(CType(Asc(Head.Chars(Counter)) + Asc(StrPasswrd.Chars(PassCounter)) + RndmNo, Byte))
                 End If
                 If PassCounter >= StrPasswrd.Length - 1 Then
                     PassCounter = 0
@@ -865,10 +865,10 @@ Public Class Form1
                 End If
                 If BlnChkProgress Then
                     FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                    If ((TmpByt.Length * 100) / IntFolderSize) > 100 Then
+                    If ((DestFile.Length * 100) / IntFolderSize) > 100 Then
                         FrmDProgrs.ProgBar1.Value = 100
                     Else
-                        FrmDProgrs.ProgBar1.Value = CType(((TmpByt.Length * 100) / IntFolderSize), Integer)
+                        FrmDProgrs.ProgBar1.Value = CType(((DestFile.Length * 100) / IntFolderSize), Integer)
                     End If
                     FrmDProgrs.LblProgrss.Text = "Overall Progress: " & FrmDProgrs.ProgBar1.Value & "% (" & FileCount & "/" & IntFilesCount & ")"
                     End Sub))
@@ -882,7 +882,7 @@ Done:
                 'Catching for when no file is read
             End Try
             Try
-                TmpByt.Close()
+                DestFile.Close()
             Catch exp1 As Exception
             End Try
             TmrProgress.Stop()
@@ -913,7 +913,7 @@ Done:
             Catch exp As Exception
             End Try
             Try
-                TmpByt.Close()
+                DestFile.Close()
             Catch exp1 As Exception
             End Try
             BlnChkProgress = False

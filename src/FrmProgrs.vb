@@ -30,7 +30,7 @@ Public Class FrmProgrs
                         ' Close errors are ignored so that Form1.Close still runs.
                         Try
                             Form1.SrcFil.Close()
-                            Form1.TmpByt.Close()
+                            Form1.DestFile.Close()
                         Catch ex As Exception
                         End Try
                         Form1.Close()
