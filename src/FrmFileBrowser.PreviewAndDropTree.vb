@@ -39,11 +39,11 @@ Partial Public Class FrmFileBrowser
 
 #Region "Timer and Worker Thread Event Handlers"
 
-    Private Sub TmrListViewLstViewSelItm_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TmrListViewItmSel.Tick
+    Private Sub TmrListViewItmSel_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TmrListViewItmSel.Tick
         Dim StrFileSize As String
         Dim StrFileSizeTemp As String
-        Dim DblFileSizeMB As String
-        Dim DblFileSizeGB As String
+        Dim StrFileSizeMB As String
+        Dim StrFileSizeGB As String
         Try
             ' The wait counter is only reset here, when the selection changes, or on error, so the
             ' timer stops itself after 51 ticks in which the focused item stayed the same.
@@ -105,25 +105,25 @@ Partial Public Class FrmFileBrowser
                     ElseIf StrFileSizeTemp >= 1024 AndAlso StrFileSizeTemp < 1024000 Then
                         StrFileSize = StrFileSizeTemp \ 1024 & " KB (" & StrFileSizeTemp & " bytes)"
                     ElseIf StrFileSizeTemp >= 1024000 AndAlso StrFileSizeTemp < 1024000000 Then
-                        DblFileSizeMB = StrFileSizeTemp / 1024 / 1024
+                        StrFileSizeMB = StrFileSizeTemp / 1024 / 1024
                         ' The MB text is cut, not rounded, and only when its string form uses "."
                         ' as the decimal separator. Below 100 it keeps two decimals, so 5500000
                         ' bytes (5.2452...) shows "5.24 MB". From 100 up it drops the decimals, so
                         ' 160000000 bytes (152.58...) shows "152 MB".
-                        If DblFileSizeMB.Contains(".") AndAlso DblFileSizeMB.Length > DblFileSizeMB.IndexOf(".") + 3 Then
-                            If DblFileSizeMB < 100 Then
-                                StrFileSize = DblFileSizeMB.Remove(DblFileSizeMB.IndexOf(".") + 3) & " MB (" & StrFileSizeTemp & " bytes)"
+                        If StrFileSizeMB.Contains(".") AndAlso StrFileSizeMB.Length > StrFileSizeMB.IndexOf(".") + 3 Then
+                            If StrFileSizeMB < 100 Then
+                                StrFileSize = StrFileSizeMB.Remove(StrFileSizeMB.IndexOf(".") + 3) & " MB (" & StrFileSizeTemp & " bytes)"
                             Else
-                                StrFileSize = DblFileSizeMB.Remove(DblFileSizeMB.IndexOf(".")) & " MB (" & StrFileSizeTemp & " bytes)"
+                                StrFileSize = StrFileSizeMB.Remove(StrFileSizeMB.IndexOf(".")) & " MB (" & StrFileSizeTemp & " bytes)"
                             End If
                         Else
-                            StrFileSize = DblFileSizeMB & " MB (" & StrFileSizeTemp & " bytes)"
+                            StrFileSize = StrFileSizeMB & " MB (" & StrFileSizeTemp & " bytes)"
                         End If
                     ElseIf StrFileSizeTemp >= 1024000000 Then
-                        DblFileSizeGB = StrFileSizeTemp / 1024 / 1024 / 1024
+                        StrFileSizeGB = StrFileSizeTemp / 1024 / 1024 / 1024
                         ' The GB text is also cut to two decimals, so 2000000000 bytes (1.8626...)
                         ' shows "1.86 GB".
-                        If DblFileSizeGB.Contains(".") AndAlso DblFileSizeGB.Length > DblFileSizeGB.IndexOf(".") + 3 Then StrFileSize = DblFileSizeGB.Remove(DblFileSizeGB.IndexOf(".") + 3) & " GB (" & StrFileSizeTemp & " bytes)" Else StrFileSize = DblFileSizeGB & " GB (" & StrFileSizeTemp & " bytes)"
+                        If StrFileSizeGB.Contains(".") AndAlso StrFileSizeGB.Length > StrFileSizeGB.IndexOf(".") + 3 Then StrFileSize = StrFileSizeGB.Remove(StrFileSizeGB.IndexOf(".") + 3) & " GB (" & StrFileSizeTemp & " bytes)" Else StrFileSize = StrFileSizeGB & " GB (" & StrFileSizeTemp & " bytes)"
                     End If
 
                     LblFileSize.Text = "Size: " & StrFileSize

@@ -100,40 +100,39 @@ Partial Public Class FrmFileBrowser
 #Region "Global Variables and Events"
 
     Friend StrFilePath As String = "" 'The already opened file
-    Dim StrPreviewTag As String = "" 'Stores the property tag of the image in the PbPreview
+    Dim StrPreviewTag As String = "" 'Stores the property tag of the item previewed in PicBxPreview
     Dim StrPreviewType As String = "" 'Stores the type of preview available
-    Dim StrDirListStart As String = "" 'The start directory of the directory list CmbBxDirList
-    Dim StrBackSelDir As String = "" 'The directory selected in PressedBack(), initially empty
-    Public StrChangedLog As String = "" 'Is set to the SetChanges() log when files changed, if empty no changes
-    Dim StrChangesLog As String = "" 'The file name of the SFE changes log file, set in SubAddFile()
+    Dim StrDirListStart As String = "" 'The header's start position, read from the end of the file in SubDecrFol()
+    Dim StrBackSelDir As String = "" 'The folder left by BtnBack_Click(), selected again in the list, initially empty
+    Public StrChangedLog As String = "" 'The log of the changes already saved, if empty no changes
+    Dim StrChangesLog As String = "" 'The log of the changes not saved yet, moved to StrChangedLog by SubSaveFile()
     Dim StrLastCombView As String = "Details" 'The previous view of the LstView control menu before changing to search mode
     Dim StrExtrFileDlg As String = "" 'StrExtrFilePath from last extract dialog
     Dim StrExtrFilePath As String = "" 'StrExtrFilePath must retain the last used file path in the extract file dialog
-    Dim TrNodeSel As TreeNode = Nothing 'Stores the currently selected Node in the TrViewDirList treeview
-    Dim ArrTrNodSrchColl As New ArrayList 'Holds the already searched TreeNodes so that they won't be searched again
+    Dim TrNodeSel As TreeNode = Nothing 'Stores the currently selected Node in the TreeView1 treeview
+    Dim ArrTrNodSrchColl As New ArrayList 'Holds the TreeNodes found by SubSearch(), indexed by the Name of their LstViewSearch items
     Dim ArrTrNodPasteColl As New ArrayList 'Holds Collection of Tree Nodes to Paste
     Dim LastDropItm As ListViewItem = Nothing 'Contains the last listviewitem that was dragged over
-    Dim SrcFil As FileStream 'Holds the fileinfo of the original file, set in GetFileInfo()
-    Dim DestFile As FileStream 'Holds the fileinfo of the destination file, set in GetFileInfo()
+    Dim SrcFil As FileStream 'The opened encrypted folder file, set in SubPrepDecrFol()
+    Dim DestFile As FileStream 'The new copy of the encrypted folder file, written by SubSaveFile()
     Dim BlnStopPreview As Boolean = False 'Set to stop the preview process
-    Public BlnCancel As Boolean = False ' In Progress CloseAfterProgressBar() if user presses cancel in FrmProgress
+    Public BlnCancel As Boolean = False ' Set by FrmProgrs if user presses cancel
     Dim BlnChanges As Boolean = False 'True if add files or add folder items have been requested
     Dim BlnShowProgress As Boolean = False 'What it says
-    Dim BlnLoading As Boolean = True 'False when GetFileList() is finished loading - prevents event handlers generating errors
     Dim BlnPaste As Boolean = False 'Indicates that a paste operation is in progress
-    Dim BlnCut As Boolean = False 'Set to True in MenuItmCut_Click() used in MenuItmPaste_Click to indicate cut and paste
-    Public BlnExitOnClose As Boolean = False 'Set to True in TrVBrowse_KeyUp() to exit program upon FrmFileBrowser close
-    Dim MsgLstChr As Integer 'Last character of the encrypted message, set in GetFileInfo() in FrmMain
-    Dim DecMsgK As Integer 'The encrypted message variable, set in GetFileInfo() in FrmMain
+    Dim BlnCut As Boolean = False 'Set to True in SubAddPaste() used in SubPaste() to indicate cut and paste
+    Public BlnExitOnClose As Boolean = False 'Set to True by Form1 for /opnfol to exit program upon FrmFileBrowser close
+    Dim MsgLstChr As Integer 'Last character of the encrypted message, set in SubPrepDecrFol()
+    Dim DecMsgK As Integer 'The random number the bytes are shifted by, set in SubPrepDecrFol()
     Dim IntSortColumn As Integer = 0 'Indicates the current column that the LstView is sorted by
-    Dim IntSortColumnSrch As Integer = 0 'As IntSortColumn but for Search ArrViewSrch
+    Dim IntSortColumnSrch As Integer = 0 'As IntSortColumn but for LstViewSearch
     ''' <summary>
     ''' Declared without a type, this field is an Object holding a boxed Integer, and arithmetic on
     ''' it is late bound.
     ''' </summary>
-    Dim IntWaitCount = 0 'Holds the current loop iteration, used in AnimateLoading()
-    Dim IntTotFilesToProgrs As Integer = 0 'Enumerator of total files to be processed by AddFiles, SetProgressBar()
-    Dim IntTotFilesProgrsd As Integer = 0 'Enumerator of files already processed by AddFiles, SetProgressBar()
+    Dim IntWaitCount = 0 'Holds the current loop iteration, used in TmrListViewItmSel_Tick()
+    Dim IntTotFilesToProgrs As Integer = 0 'Enumerator of total files to be processed, shown in FrmDProgrs
+    Dim IntTotFilesProgrsd As Integer = 0 'Enumerator of files already processed, shown in FrmDProgrs
     ''' <summary>
     ''' The thread is created once per form instance, and a Thread object can only be started once.
     ''' Another preview run needs a new Thread assigned here. The preview code runs off the UI
@@ -145,16 +144,16 @@ Partial Public Class FrmFileBrowser
     ''' controls directly.
     ''' </summary>
     Dim ThrSaveFile As New Threading.Thread(AddressOf SubSaveFile) 'Thread to carry out File Save as a background task
-    Dim TmpByt As Byte 'A buffer to hold unencrypted binary data read from file
+    Dim TmpByt As Byte 'A buffer to hold one encrypted byte read from file
     ''' <summary>
     ''' This field initializer builds a progress form together with every browser form, before
     ''' InitializeComponent runs.
     ''' </summary>
-    Dim FrmDProgrs As New FrmProgrs 'Instance of the progress dialog, set in SubEncrypt()
+    Dim FrmDProgrs As New FrmProgrs 'Instance of the progress dialog
     ''' <summary>
     ''' This is a 100 x 50 pixel bitmap that holds a GDI+ resource for as long as the form keeps it.
     ''' </summary>
-    Dim BmpLoading As New Bitmap(100, 50) 'Contains bitmap playing loading animation in PbxView
+    Dim BmpLoading As New Bitmap(100, 50) 'Contains bitmap playing loading animation in PicBxPreview
 #End Region
 
     ''' <summary>
