@@ -22,25 +22,25 @@ Partial Public Class FrmFileBrowser
             'add nodes
             Dim TrNodeAdd As TreeNode = TrNodeAddIn
             Dim ArrSplitPath As New ArrayList
-            Dim DrInfoo As IO.DirectoryInfo = FileIO.FileSystem.GetDirectoryInfo(StrPathIn) 'pathin to info
-            If TrNodeAddIn.Nodes.ContainsKey(DrInfoo.Name) = False Then
+            Dim DrInfoIn As IO.DirectoryInfo = FileIO.FileSystem.GetDirectoryInfo(StrPathIn) 'pathin to info
+            If TrNodeAddIn.Nodes.ContainsKey(DrInfoIn.Name) = False Then
                 'Add a node with no error:
-                TrNodeAddIn.Nodes.Add(DrInfoo.Name, DrInfoo.Name).ImageKey = "0folder"
-                TrNodeAddIn.Nodes.Item(DrInfoo.Name).SelectedImageKey = "0folder"
+                TrNodeAddIn.Nodes.Add(DrInfoIn.Name, DrInfoIn.Name).ImageKey = "0folder"
+                TrNodeAddIn.Nodes.Item(DrInfoIn.Name).SelectedImageKey = "0folder"
                 ' The tag holds the UTC creation time and the attributes, joined by "~".
-                TrNodeAddIn.Nodes.Item(DrInfoo.Name).Tag = DrInfoo.CreationTimeUtc & "~" & DrInfoo.Attributes
+                TrNodeAddIn.Nodes.Item(DrInfoIn.Name).Tag = DrInfoIn.CreationTimeUtc & "~" & DrInfoIn.Attributes
 
-                TrNodeAdd = TrNodeAddIn.Nodes.Item(DrInfoo.Name)
+                TrNodeAdd = TrNodeAddIn.Nodes.Item(DrInfoIn.Name)
 
-                StrChangesLog &= "> Added a folder named """ & DrInfoo.Name & """ in folder """ & TrNodeAddIn.FullPath & """" & vbNewLine & vbNewLine
+                StrChangesLog &= "> Added a folder named """ & DrInfoIn.Name & """ in folder """ & TrNodeAddIn.FullPath & """" & vbNewLine & vbNewLine
             End If
 
             ' Looked up by name rather than with TrNodeAdd, so it also works when the folder node
             ' already existed.
-            SubAddFiles(Directory.GetFiles(StrPathIn), TrNodeAddIn.Nodes.Item(DrInfoo.Name))
+            SubAddFiles(Directory.GetFiles(StrPathIn), TrNodeAddIn.Nodes.Item(DrInfoIn.Name))
 
             'reset
-            DrInfoo = Nothing
+            DrInfoIn = Nothing
 
             For Each StrDir As String In ArrDirColl
                 'pathin to info
@@ -98,7 +98,7 @@ Partial Public Class FrmFileBrowser
     ''' Calculates the total size of all files.
     ''' </summary>
     Private Function FnCalcFileSize() As Long
-        Dim IntLenghts As Long = 0
+        Dim LngLengths As Long = 0
 
         Try
             If TreeView1.Nodes.Count > 0 Then
@@ -114,7 +114,7 @@ Partial Public Class FrmFileBrowser
                         If TrNodeSelec.Name.Remove(TrNodeSelec.Name.IndexOf(" ")) = "file" Then
                             ' The tag holds start and end offsets joined by "~", and both ends
                             ' count. For example, "100~199" adds 100.
-                            IntLenghts += (CDbl(TrNodeSelec.Tag.ToString.Split("~"c)(1)) - _
+                            LngLengths += (CDbl(TrNodeSelec.Tag.ToString.Split("~"c)(1)) - _
                                            CDbl(TrNodeSelec.Tag.ToString.Split("~"c)(0)) + 1)
                         End If
                     End If
@@ -133,7 +133,7 @@ Partial Public Class FrmFileBrowser
         Catch ex As Exception
             MsgBox(ex.Message & ControlChars.NewLine & ControlChars.NewLine & "Error: Calculate File Size")
         End Try
-        Return IntLenghts
+        Return LngLengths
     End Function
 
     ''' <summary>

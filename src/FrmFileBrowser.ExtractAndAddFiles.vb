@@ -38,9 +38,9 @@ Partial Public Class FrmFileBrowser
                         If My.Computer.FileSystem.FileExists(StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters)) Then
                             If StrExtrFileDlg = "" Then
                                 'dialog
-                                Dim FILVar As FileInfo = My.Computer.FileSystem.GetFileInfo(StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters))
+                                Dim FilInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters))
                                 DlgFileOverwrite.TxtBxMsg.Text = "# File Already Exist: " & StrExtrFilePath & "\" & NodFirstchildNode.FullPath.Remove(0, NodNumOfCharacters)
-                                DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FILVar.Length & " | Date Created: " & FILVar.CreationTime)
+                                DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FilInfo.Length & " | Date Created: " & FilInfo.CreationTime)
                                 DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & vbCrLf & "# File Extracting: " & NodFirstchildNode.FullPath)
                                 Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(NodFirstchildNode.Tag.ToString.Split("~"c)(1)) - CDbl(NodFirstchildNode.Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & NodFirstchildNode.Tag.Split("~")(2)) : Catch ex As Exception : End Try
                                 StrExtrFileDlg = Invoke(New Func(Of String)(AddressOf DlgFileOverwrite.FnResult)) 'Shown by the thread that owns the browser
@@ -107,9 +107,9 @@ Partial Public Class FrmFileBrowser
                 If My.Computer.FileSystem.FileExists(StrExtrFilePath & "\" & TrNodeToExtr.Text) Then
                     If StrExtrFileDlg = "" Then
                         'dialog
-                        Dim FILVar As FileInfo = My.Computer.FileSystem.GetFileInfo(StrExtrFilePath & "\" & TrNodeToExtr.Text)
+                        Dim FilInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(StrExtrFilePath & "\" & TrNodeToExtr.Text)
                         DlgFileOverwrite.TxtBxMsg.Text = "# File Already Exist: " & StrExtrFilePath & "\" & TrNodeToExtr.Text
-                        DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FILVar.Length & " | Date Created: " & FILVar.CreationTime)
+                        DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FilInfo.Length & " | Date Created: " & FilInfo.CreationTime)
                         DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & vbCrLf & "# File Extracting: " & TrNodeToExtr.FullPath)
                         Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(TrNodeToExtr.Tag.ToString.Split("~"c)(1)) - CDbl(TrNodeToExtr.Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & TrNodeToExtr.Tag.Split("~")(2)) : Catch ex As Exception : End Try
                         StrExtrFileDlg = Invoke(New Func(Of String)(AddressOf DlgFileOverwrite.FnResult)) 'Shown by the thread that owns the browser
@@ -160,11 +160,11 @@ Partial Public Class FrmFileBrowser
     'it handels the extract process from once file form source file
     'get the the message lenght to read characters to extract
     Private Sub SubExtrFile(ByVal StrPath As String, ByVal StrItemTag As String)
-        Dim FilSys As FileStream
+        Dim FilExtr As FileStream
         Try
-            FilSys = New FileStream(StrPath, FileMode.Create)
+            FilExtr = New FileStream(StrPath, FileMode.Create)
             SyncLock SrcFil
-                SyncLock FilSys
+                SyncLock FilExtr
                     Dim BytNumLoop As Long
                     SrcFil.Position = CLng(StrItemTag.Split("~"c)(0))
                     Dim PassIndx As Integer = 0
@@ -174,12 +174,12 @@ Partial Public Class FrmFileBrowser
                         TmpByt = CByte(SrcFil.ReadByte)
                         If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK < 0 Then
                             If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 < 0 Then
-                                FilSys.WriteByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 + 256)
+                                FilExtr.WriteByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 + 256)
                             Else
-                                FilSys.WriteByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256)
+                                FilExtr.WriteByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256)
                             End If
                         Else
-                            FilSys.WriteByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK)
+                            FilExtr.WriteByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK)
                         End If
                         'to loop in StrPasswrd to decrypt the letters by it
                         If PassIndx >= StrPasswrd.Length - 1 Then
@@ -195,11 +195,11 @@ Partial Public Class FrmFileBrowser
                             End Sub))
                         End If
                         If BlnCancel Then
-                            FilSys.Close()
+                            FilExtr.Close()
                             Exit Sub
                         End If
                     Next
-                    FilSys.Close()
+                    FilExtr.Close()
                 End SyncLock
             End SyncLock
             Try
@@ -214,7 +214,7 @@ Partial Public Class FrmFileBrowser
             FrmDProgrs.LblProgrssFile.Text = "Current File Progress: 100%"
             End Sub))
         Catch ex As Exception
-            If FilSys IsNot Nothing Then FilSys.Close()
+            If FilExtr IsNot Nothing Then FilExtr.Close()
             MsgBox(ex.Message & vbNewLine & vbNewLine & "Error: Extract File")
         End Try
     End Sub
@@ -232,9 +232,9 @@ Partial Public Class FrmFileBrowser
                         If StrFileNameDlg = "" Then
                             DlgFileOverwrite.TxtBxMsg.Text = "# File Already Exist: " & TrNodSaveIn.Nodes.Item(StrKey).FullPath
                             Try : DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & CDbl(TrNodSaveIn.Nodes.Item(StrKey).Tag.ToString.Split("~"c)(1)) - CDbl(TrNodSaveIn.Nodes.Item(StrKey).Tag.ToString.Split("~"c)(0)) + 1 & " | Date Created: " & TrNodSaveIn.Nodes.Item(StrKey).Tag.Split("~")(2)) : Catch ex As Exception : End Try
-                            Dim FILVar As FileInfo = My.Computer.FileSystem.GetFileInfo(StrFilC)
+                            Dim FilInfo As FileInfo = My.Computer.FileSystem.GetFileInfo(StrFilC)
                             DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & vbCrLf & "# File Adding: " & StrFilC)
-                            DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FILVar.Length & " | Date Created: " & FILVar.CreationTime)
+                            DlgFileOverwrite.TxtBxMsg.AppendText(vbCrLf & "   Size: " & FilInfo.Length & " | Date Created: " & FilInfo.CreationTime)
                             StrFileNameDlg = DlgFileOverwrite.FnResult
                         End If
 

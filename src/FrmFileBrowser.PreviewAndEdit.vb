@@ -18,18 +18,18 @@ Partial Public Class FrmFileBrowser
                 Dim IntPasCnt As Integer = 0
                 IntPasCnt = (SrcFil.Position - MsgLstChr - 1) Mod StrPasswrd.Length
 
-                Dim StrmOutMsg As New MemoryStream
+                Dim StrmPreview As New MemoryStream
 
                 For j As Double = 0 To StrPreviewTag.Split("~")(1) - StrPreviewTag.Split("~")(0)
                     TmpByt = SrcFil.ReadByte
                     If (TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK) < 0 Then 'this routine ensures that the written value is positive
                         If (TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK + 256) < 0 Then
-                            StrmOutMsg.WriteByte(TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK + 256 + 256)
+                            StrmPreview.WriteByte(TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK + 256 + 256)
                         Else
-                            StrmOutMsg.WriteByte(TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK + 256)
+                            StrmPreview.WriteByte(TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK + 256)
                         End If
                     Else
-                        StrmOutMsg.WriteByte(TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK)
+                        StrmPreview.WriteByte(TmpByt - Asc(StrPasswrd(IntPasCnt)) - DecMsgK)
                     End If
 
                     If IntPasCnt >= StrPasswrd.Length - 1 Then
@@ -48,8 +48,8 @@ Partial Public Class FrmFileBrowser
                     Try
                         RchTxtBxPreview.Visible = False
                         PicBxPreview.Visible = True
-                        StrmOutMsg.Position = 0
-                        PicBxPreview.Image = Bitmap.FromStream(StrmOutMsg)
+                        StrmPreview.Position = 0
+                        PicBxPreview.Image = Bitmap.FromStream(StrmPreview)
                         If PicBxPreview.Image.Size.Width > PicBxPreview.Size.Width Or PicBxPreview.Image.Height > PicBxPreview.Size.Height Then
                             PicBxPreview.SizeMode = PictureBoxSizeMode.Zoom
                         Else
@@ -66,15 +66,15 @@ Partial Public Class FrmFileBrowser
                     If StrPreviewType.Contains("text") Then
                         PicBxPreview.Image = Nothing
                         PicBxPreview.Visible = False
-                        StrmOutMsg.Position = 0
-                        RchTxtBxPreview.LoadFile(StrmOutMsg, RichTextBoxStreamType.PlainText)
+                        StrmPreview.Position = 0
+                        RchTxtBxPreview.LoadFile(StrmPreview, RichTextBoxStreamType.PlainText)
                         RchTxtBxPreview.Visible = True
                     Else
                         If StrPreviewType.Contains("rtf") Then
                             PicBxPreview.Image = Nothing
                             PicBxPreview.Visible = False
-                            StrmOutMsg.Position = 0
-                            RchTxtBxPreview.LoadFile(StrmOutMsg, RichTextBoxStreamType.RichText)
+                            StrmPreview.Position = 0
+                            RchTxtBxPreview.LoadFile(StrmPreview, RichTextBoxStreamType.RichText)
                             RchTxtBxPreview.Visible = True
                         End If
                     End If
@@ -267,9 +267,9 @@ Partial Public Class FrmFileBrowser
                 SubDecrFol()
 
                 Dim TrNodeSltFil As TreeNode = TreeView1.Nodes(0)
-                For Each StrPsh As String In StrTrNdPathOld.Split("\")
-                    If TrNodeSltFil.Nodes.ContainsKey(StrPsh) Then
-                        TrNodeSltFil = TrNodeSltFil.Nodes(StrPsh)
+                For Each StrNodName As String In StrTrNdPathOld.Split("\")
+                    If TrNodeSltFil.Nodes.ContainsKey(StrNodName) Then
+                        TrNodeSltFil = TrNodeSltFil.Nodes(StrNodName)
                     End If
                 Next
                 TreeView1.SelectedNode = TrNodeSltFil

@@ -13,7 +13,7 @@ Partial Public Class FrmFileBrowser
                 Dim StrDecrMsg As String = ""
                 StrDirListStart = ""
                 Dim StrDirListStartNum As String = ""
-                Dim MsgFirLstChr = 0
+                Dim PassIndx = 0
 
                 Dim TmpEndPos As Integer = 0
 
@@ -25,30 +25,30 @@ Partial Public Class FrmFileBrowser
                     TmpEndPos = CInt(SrcFil.Length - 1)
                 End If
 
-                MsgFirLstChr = CInt(SrcFil.Position - MsgLstChr - 1 - ((SrcFil.Position - MsgLstChr - 1) \ (StrPasswrd.Length)) * StrPasswrd.Length)
+                PassIndx = CInt(SrcFil.Position - MsgLstChr - 1 - ((SrcFil.Position - MsgLstChr - 1) \ (StrPasswrd.Length)) * StrPasswrd.Length)
 
                 For i As Integer = 0 To TmpEndPos Step 1
                     TmpByt = CByte(SrcFil.ReadByte)
-                    If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK < 0 Then
-                        If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 < 0 Then
-                            If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 + 256 = 62 Then
+                    If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK < 0 Then
+                        If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 < 0 Then
+                            If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 + 256 = 62 Then
                                 StrDirListStartNum = CStr(SrcFil.Position)
                             End If
                         Else
-                            If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 = 62 Then
+                            If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 = 62 Then
                                 StrDirListStartNum = CStr(SrcFil.Position)
                             End If
                         End If
                     Else
-                        If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK = 62 Then
+                        If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK = 62 Then
                             StrDirListStartNum = CStr(SrcFil.Position)
                         End If
                     End If
 
-                    If MsgFirLstChr >= StrPasswrd.Length - 1 Then
-                        MsgFirLstChr = 0
+                    If PassIndx >= StrPasswrd.Length - 1 Then
+                        PassIndx = 0
                     Else
-                        MsgFirLstChr += 1
+                        PassIndx += 1
                     End If
                 Next
 
@@ -62,24 +62,24 @@ Partial Public Class FrmFileBrowser
                 Else
 
                     SrcFil.Position = CLng(StrDirListStartNum)
-                    MsgFirLstChr = CInt(SrcFil.Position - MsgLstChr - 1 - ((SrcFil.Position - MsgLstChr - 1) \ (StrPasswrd.Length)) * StrPasswrd.Length)
+                    PassIndx = CInt(SrcFil.Position - MsgLstChr - 1 - ((SrcFil.Position - MsgLstChr - 1) \ (StrPasswrd.Length)) * StrPasswrd.Length)
 
                     For i As Long = SrcFil.Position To SrcFil.Length - 1 Step 1
                         TmpByt = CByte(SrcFil.ReadByte)
-                        If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK < 0 Then
-                            If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 < 0 Then
-                                StrDirListStart &= Chr(TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 + 256)
+                        If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK < 0 Then
+                            If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 < 0 Then
+                                StrDirListStart &= Chr(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 + 256)
                             Else
-                                StrDirListStart &= Chr(TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256)
+                                StrDirListStart &= Chr(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256)
                             End If
                         Else
-                            StrDirListStart &= Chr(TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK)
+                            StrDirListStart &= Chr(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK)
                         End If
 
-                        If MsgFirLstChr >= StrPasswrd.Length - 1 Then
-                            MsgFirLstChr = 0
+                        If PassIndx >= StrPasswrd.Length - 1 Then
+                            PassIndx = 0
                         Else
-                            MsgFirLstChr += 1
+                            PassIndx += 1
                         End If
                     Next i
 
@@ -93,24 +93,24 @@ Partial Public Class FrmFileBrowser
 
                         Dim BytDirListByte As New List(Of Byte)
                         SrcFil.Position = CLng(StrDirListStart)
-                        MsgFirLstChr = CInt(SrcFil.Position - MsgLstChr - 1 - ((SrcFil.Position - MsgLstChr - 1) \ (StrPasswrd.Length)) * StrPasswrd.Length)
+                        PassIndx = CInt(SrcFil.Position - MsgLstChr - 1 - ((SrcFil.Position - MsgLstChr - 1) \ (StrPasswrd.Length)) * StrPasswrd.Length)
 
                         For i As Double = 0 To CDbl(StrDirListStartNum) - CDbl(StrDirListStart) - 1 Step 1
                             TmpByt = CByte(SrcFil.ReadByte)
-                            If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK < 0 Then
-                                If TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 < 0 Then
-                                    BytDirListByte.Add(CByte(TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256 + 256))
+                            If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK < 0 Then
+                                If TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 < 0 Then
+                                    BytDirListByte.Add(CByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256 + 256))
                                 Else
-                                    BytDirListByte.Add(CByte(TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK + 256))
+                                    BytDirListByte.Add(CByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK + 256))
                                 End If
                             Else
-                                BytDirListByte.Add(CByte(TmpByt - Asc(StrPasswrd.Chars(MsgFirLstChr)) - DecMsgK))
+                                BytDirListByte.Add(CByte(TmpByt - Asc(StrPasswrd.Chars(PassIndx)) - DecMsgK))
                             End If
 
-                            If MsgFirLstChr >= StrPasswrd.Length - 1 Then
-                                MsgFirLstChr = 0
+                            If PassIndx >= StrPasswrd.Length - 1 Then
+                                PassIndx = 0
                             Else
-                                MsgFirLstChr += 1
+                                PassIndx += 1
                             End If
                         Next i
 
@@ -283,7 +283,7 @@ Partial Public Class FrmFileBrowser
 
                             TreeView1.EndUpdate()
 
-                            LblNumTotFilsTV.Text = "Total " & CStr(TmpNumTotFolds) & " folders and " & CStr(TmpNumTotFils) & " files"
+                            LblNumTotFilsTV.Text = "Total " & TmpNumTotFolds & " folders and " & TmpNumTotFils & " files"
 
                             SubLoadInView()
 

@@ -9,13 +9,13 @@ Partial Public Class FrmFileBrowser
         Try
             FrmDProgrs.BoolAllowExit = False
             IntTotFilesToProgrs = TreeView1.GetNodeCount(True) - 1
-            Dim StrBegStamp As String = ""
+            Dim StrHead As String = ""
             Dim TrNodeStampFiles As TreeNode = TreeView1.Nodes("\")
             Dim IntCounterPasswrd As Integer = 0
-            Dim RandSpc As Random = New Random
+            Dim Rndm As Random = New Random
             Dim DestFilName As String
             Do
-                DestFilName = StrFilePath & RandSpc.Next(0, 1000)
+                DestFilName = StrFilePath & Rndm.Next(0, 1000)
             Loop Until Not FileIO.FileSystem.FileExists(DestFilName)
             DestFile = New FileStream(DestFilName, FileMode.Create)
             SyncLock SrcFil
@@ -23,7 +23,7 @@ Partial Public Class FrmFileBrowser
                 For intCounter = 0 To MsgLstChr
                     DestFile.WriteByte(SrcFil.ReadByte)
                 Next
-                StrBegStamp &= "<"
+                StrHead &= "<"
                 For IntCounterNode = 1 To TreeView1.GetNodeCount(True)
                     If TrNodeStampFiles.FullPath.Length > 2 Then
                         FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
@@ -32,21 +32,21 @@ Partial Public Class FrmFileBrowser
                         End Sub))
                         If TrNodeStampFiles.ImageKey.Contains("0folder") Then
                             If TrNodeStampFiles.Tag = "" Then
-                                StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "|"
+                                StrHead &= TrNodeStampFiles.FullPath.Remove(0, 2) & "|"
                             Else
-                                StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "~" & TrNodeStampFiles.Tag & "|"
+                                StrHead &= TrNodeStampFiles.FullPath.Remove(0, 2) & "~" & TrNodeStampFiles.Tag & "|"
                             End If
                         ElseIf TrNodeStampFiles.Name.Remove(TrNodeStampFiles.Name.IndexOf(" ")) = "file" Then
                             Dim LongLenNewFil As Long = TrNodeStampFiles.Tag.ToString.Split("~"c)(1) - TrNodeStampFiles.Tag.ToString.Split("~"c)(0)
-                            StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "!" & DestFile.Length & "~" & DestFile.Length + LongLenNewFil & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(2) & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(3) & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(4) & "|"
+                            StrHead &= TrNodeStampFiles.FullPath.Remove(0, 2) & "!" & DestFile.Length & "~" & DestFile.Length + LongLenNewFil & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(2) & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(3) & "~" & TrNodeStampFiles.Tag.ToString.Split("~"c)(4) & "|"
                             SrcFil.Position = TrNodeStampFiles.Tag.ToString.Split("~"c)(0)
-                            For loopa = 0 To LongLenNewFil
+                            For Counter = 0 To LongLenNewFil
                                 'The key of a byte follows its position after the message, so a moved byte is keyed again
                                 DestFile.WriteByte((SrcFil.ReadByte - Asc(StrPasswrd.Chars((SrcFil.Position - MsgLstChr - 2) Mod StrPasswrd.Length)) + Asc(StrPasswrd.Chars((DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length)) + 256) Mod 256)
                                 If BlnShowProgress Then
                                     BlnShowProgress = False
                                     FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                                    FrmDProgrs.ProgBarFile.Value = loopa * 100 \ (LongLenNewFil + 1)
+                                    FrmDProgrs.ProgBarFile.Value = Counter * 100 \ (LongLenNewFil + 1)
                                     FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
                                     End Sub))
                                 End If
@@ -57,21 +57,21 @@ Partial Public Class FrmFileBrowser
                         ElseIf TrNodeStampFiles.Name.Remove(TrNodeStampFiles.Name.IndexOf(" ")) = "new" Then
                             If FileIO.FileSystem.FileExists(TrNodeStampFiles.Tag) Then
                                 Dim FilInfo As FileInfo = FileIO.FileSystem.GetFileInfo(TrNodeStampFiles.Tag)
-                                StrBegStamp &= TrNodeStampFiles.FullPath.Remove(0, 2) & "!" & DestFile.Length & "~" & (DestFile.Length + (FilInfo.Length - 1)) & "~" & FilInfo.CreationTimeUtc & "~" & FilInfo.LastWriteTimeUtc & "~" & FilInfo.Attributes & "|"
-                                Using SrcFilless As FileStream = New FileStream(TrNodeStampFiles.Tag, FileMode.Open, FileAccess.Read) 'Closed also on a cancel or an error
-                                SrcFilless.Position = 0
-                                Dim setdt As Byte
+                                StrHead &= TrNodeStampFiles.FullPath.Remove(0, 2) & "!" & DestFile.Length & "~" & (DestFile.Length + (FilInfo.Length - 1)) & "~" & FilInfo.CreationTimeUtc & "~" & FilInfo.LastWriteTimeUtc & "~" & FilInfo.Attributes & "|"
+                                Using SrcFilNew As FileStream = New FileStream(TrNodeStampFiles.Tag, FileMode.Open, FileAccess.Read) 'Closed also on a cancel or an error
+                                SrcFilNew.Position = 0
+                                Dim SrcByt As Byte
                                 IntCounterPasswrd = (DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length 'Keyed by position, as SubEncrFol does
-                                For loopa = 0 To FilInfo.Length - 1
-                                    setdt = SrcFilless.ReadByte
-                                    If setdt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK > 255 Then
-                                        If setdt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 > 255 Then
-                                            DestFile.WriteByte(setdt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 - 256)
+                                For Counter = 0 To FilInfo.Length - 1
+                                    SrcByt = SrcFilNew.ReadByte
+                                    If SrcByt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK > 255 Then
+                                        If SrcByt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 > 255 Then
+                                            DestFile.WriteByte(SrcByt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 - 256)
                                         Else
-                                            DestFile.WriteByte(setdt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256)
+                                            DestFile.WriteByte(SrcByt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256)
                                         End If
                                     Else
-                                        DestFile.WriteByte(setdt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK)
+                                        DestFile.WriteByte(SrcByt + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK)
                                     End If
                                     If IntCounterPasswrd >= StrPasswrd.Length - 1 Then
                                         IntCounterPasswrd = 0
@@ -81,7 +81,7 @@ Partial Public Class FrmFileBrowser
                                     If BlnShowProgress Then
                                         BlnShowProgress = False
                                         FrmDProgrs.Invoke(New MethodInvoker(Sub() 'Updated by the thread that owns the progress window
-                                        FrmDProgrs.ProgBarFile.Value = loopa * 100 \ FilInfo.Length
+                                        FrmDProgrs.ProgBarFile.Value = Counter * 100 \ FilInfo.Length
                                         FrmDProgrs.LblProgrssFile.Text = "Current File Progress: " & FrmDProgrs.ProgBarFile.Value & "%"
                                         End Sub))
                                     End If
@@ -89,8 +89,8 @@ Partial Public Class FrmFileBrowser
                                         GoTo SkipToEnd
                                     End If
                                 Next
-                                SrcFilless.Close()
-                                SrcFilless.Dispose()
+                                SrcFilNew.Close()
+                                SrcFilNew.Dispose()
                                 End Using
                             End If
                         End If
@@ -119,17 +119,17 @@ LoopEndPart:        BlnShowProgress = False
                         GoTo SkipToEnd
                     End If
                 Next
-                StrBegStamp &= ">" & DestFile.Length
+                StrHead &= ">" & DestFile.Length
                 IntCounterPasswrd = (DestFile.Length - MsgLstChr - 1) Mod StrPasswrd.Length
-                For loopa = 0 To StrBegStamp.Length - 1
-                    If Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK > 255 Then
-                        If Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 > 255 Then
-                            DestFile.WriteByte(Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 - 256)
+                For Counter = 0 To StrHead.Length - 1
+                    If Asc(StrHead(Counter)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK > 255 Then
+                        If Asc(StrHead(Counter)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 > 255 Then
+                            DestFile.WriteByte(Asc(StrHead(Counter)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256 - 256)
                         Else
-                            DestFile.WriteByte(Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256)
+                            DestFile.WriteByte(Asc(StrHead(Counter)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK - 256)
                         End If
                     Else
-                        DestFile.WriteByte(Asc(StrBegStamp(loopa)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK)
+                        DestFile.WriteByte(Asc(StrHead(Counter)) + Asc(StrPasswrd.Chars(IntCounterPasswrd)) + DecMsgK)
                     End If
                     If IntCounterPasswrd >= StrPasswrd.Length - 1 Then
                         IntCounterPasswrd = 0
@@ -215,12 +215,12 @@ SkipToEnd:
         Try
             Dim TrNodeCurDir As TreeNode = TrNodeSel
             Dim ListOfSelItemsInLstVw As New ArrayList
-            Dim StrIdxOfFocLstItm As Integer = 0
+            Dim IntIdxOfFocLstItm As Integer = 0
             Try
                 If TrNodeCurDir.FullPath = TrNodeLstViewDir.FullPath Then
                     If ListView1.SelectedItems.Count > 0 Then
                         ListOfSelItemsInLstVw.AddRange(ListView1.SelectedItems)
-                        StrIdxOfFocLstItm = ListView1.SelectedItems.IndexOfKey(ListView1.FocusedItem.Name)
+                        IntIdxOfFocLstItm = ListView1.SelectedItems.IndexOfKey(ListView1.FocusedItem.Name)
                     End If
                 End If
             Catch ex As Exception
@@ -308,16 +308,16 @@ LoadingEnd:     ListView1.Items.Clear()
             ListView1.Sort()
             ListView1.ListViewItemSorter = New ListViewSorter(IntSortColumn, ListView1.Sorting)
             ListView1.EndUpdate()
-            LblNumSelFilsLV.Text = CType(ListView1.SelectedItems.Count, String) & " of " & CType(ListView1.Items.Count, String) & " items selected"
+            LblNumSelFilsLV.Text = ListView1.SelectedItems.Count & " of " & ListView1.Items.Count & " items selected"
             If ListView1.Items.Count > 0 Then
                 ListView1.Items.Item(0).Focused = True
                 If ListOfSelItemsInLstVw.Count > 0 Then
                     For Each LstViewItem In ListOfSelItemsInLstVw
                         If ListView1.Items.ContainsKey(LstViewItem.Name) Then ListView1.Items.Item(LstViewItem.Name).Selected = True
                     Next
-                    If StrIdxOfFocLstItm >= 0 AndAlso ListView1.SelectedItems.Count > StrIdxOfFocLstItm Then
-                        ListView1.SelectedItems(StrIdxOfFocLstItm).Focused = True
-                        ListView1.SelectedItems(StrIdxOfFocLstItm).EnsureVisible()
+                    If IntIdxOfFocLstItm >= 0 AndAlso ListView1.SelectedItems.Count > IntIdxOfFocLstItm Then
+                        ListView1.SelectedItems(IntIdxOfFocLstItm).Focused = True
+                        ListView1.SelectedItems(IntIdxOfFocLstItm).EnsureVisible()
                     End If
                 End If
                 If StrBackSelDir <> "" Then

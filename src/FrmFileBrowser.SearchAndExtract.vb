@@ -29,7 +29,7 @@ Partial Public Class FrmFileBrowser
             ' The loop runs once per node counted above, so the walk below must visit exactly
             ' those nodes. With AllDir it covers every node under "\"; with SubDir off it covers
             ' only the direct children.
-            For IntCountTotNodCou As Integer = 1 To IntTotNodCount
+            For IntNodCounter As Integer = 1 To IntTotNodCount
                 ' Nodes whose full path is two characters or shorter are never listed, but the
                 ' walk still passes through them.
                 If TrNodeLoopDir.FullPath.Length > 2 Then

@@ -29,20 +29,20 @@ Partial Public Class FrmFileBrowser
                     If LstViewSearch.SelectedItems.Count > 1 Then 'If Multiple Items are selected
                         TmpCntr = 1
                         TmpCntr2 = 1
-                        Dim ArrAlrdIncCkRndmNam As New ArrayList
-                        Dim TmpTrNSDbMrgCkr As TreeNode
+                        Dim ArrRenamedItms As New ArrayList
+                        Dim TmpTrNodNext As TreeNode
                         For Each TmpLstItm As ListViewItem In LstViewSearch.SelectedItems
                             'Cheaking Node Count to get NextNode
                             If DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).GetNodeCount(True) > 0 Then
-                                TmpTrNSDbMrgCkr = DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).Nodes(0)
+                                TmpTrNodNext = DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).Nodes(0)
 
-                                For TmpFrNxtNodCnt As Integer = 1 To DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).GetNodeCount(True)
-                                    If TmpTrNSDbMrgCkr Is Nothing Then Exit For 'The walk left the last folder of the tree
+                                For TmpNodCnt As Integer = 1 To DirectCast(ArrTrNodSrchColl.Item(TmpLstItm.Name), TreeNode).GetNodeCount(True)
+                                    If TmpTrNodNext Is Nothing Then Exit For 'The walk left the last folder of the tree
                                     'Check for True Next Nodes
-                                    If Object.Equals(TmpTrNSDbMrgCkr, TmpTrNSDbMrgCkr.Parent.LastNode) Then
-                                        TmpTrNSDbMrgCkr = TmpTrNSDbMrgCkr.Parent.NextNode
+                                    If Object.Equals(TmpTrNodNext, TmpTrNodNext.Parent.LastNode) Then
+                                        TmpTrNodNext = TmpTrNodNext.Parent.NextNode
                                     Else
-                                        TmpTrNSDbMrgCkr = TmpTrNSDbMrgCkr.NextNode
+                                        TmpTrNodNext = TmpTrNodNext.NextNode
                                     End If
                                 Next
                             End If
@@ -63,7 +63,7 @@ Partial Public Class FrmFileBrowser
                                 'Evaluating Folder Name
                                 Do Until Not DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.ContainsKey(StrNewName) _
                                     OrElse (LstViewSearch.SelectedItems.ContainsKey(ArrTrNodSrchColl.IndexOf(DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.Item(StrNewName))) _
-                                    AndAlso Not ArrAlrdIncCkRndmNam.Contains(ArrTrNodSrchColl.IndexOf(DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.Item(StrNewName)).ToString))
+                                    AndAlso Not ArrRenamedItms.Contains(ArrTrNodSrchColl.IndexOf(DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.Item(StrNewName)).ToString))
 
                                     If e.Label.Contains(".") Then
                                         StrNewName = e.Label.Remove(e.Label.LastIndexOf(".")) + " (" + CStr(TmpCntr) + ")"
@@ -75,7 +75,7 @@ Partial Public Class FrmFileBrowser
 
                                 ' Records this item as renamed, so a later selected item treats
                                 ' its new name as taken rather than as one about to be freed.
-                                ArrAlrdIncCkRndmNam.Add(li.Name)
+                                ArrRenamedItms.Add(li.Name)
 
                                 ' The log line is built before the rename so li.Text still holds
                                 ' the old name.
@@ -103,7 +103,7 @@ Partial Public Class FrmFileBrowser
                                 'Evaluating Duplicate File Name
                                 Do Until Not DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.ContainsKey("file " + StrNewName) _
                                     OrElse (LstViewSearch.SelectedItems.ContainsKey(ArrTrNodSrchColl.IndexOf(DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.Item("file " + StrNewName))) _
-                                    AndAlso Not ArrAlrdIncCkRndmNam.Contains(ArrTrNodSrchColl.IndexOf(DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.Item("file " + StrNewName)).ToString))
+                                    AndAlso Not ArrRenamedItms.Contains(ArrTrNodSrchColl.IndexOf(DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.Nodes.Item("file " + StrNewName)).ToString))
 
                                     If e.Label.Contains(".") Then
                                         If li.Text.Contains(".") Then
@@ -117,7 +117,7 @@ Partial Public Class FrmFileBrowser
                                     TmpCntr2 += 1
                                 Loop
 
-                                ArrAlrdIncCkRndmNam.Add(li.Name)
+                                ArrRenamedItms.Add(li.Name)
 
                                 StrChangesLog = StrChangesLog + "> Rename file """ + li.Text + """ to """ + StrNewName + """ in folder """ + DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Parent.FullPath + """" + vbNewLine + vbNewLine
                                 DirectCast(ArrTrNodSrchColl.Item(li.Name), TreeNode).Text = StrNewName
@@ -246,26 +246,26 @@ Partial Public Class FrmFileBrowser
 
     Private Sub LstViewSearch_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LstViewSearch.DragOver, ListView1.DragOver
         Dim clientPoint As Point
-        Dim PntMNodAtLoc As ListViewItem
+        Dim LstItmAtPoint As ListViewItem
         Dim LstViewOver As ListView = sender 'The search list or ListView1
         Try
             'Point Location of Veiw
             clientPoint = LstViewOver.PointToClient(New Point(e.X, e.Y))
             'Retriving item at point location
-            PntMNodAtLoc = LstViewOver.GetItemAt(clientPoint.X, clientPoint.Y)
+            LstItmAtPoint = LstViewOver.GetItemAt(clientPoint.X, clientPoint.Y)
             'Checking if Item exists at with Y point location
-            If PntMNodAtLoc IsNot Nothing Then
+            If LstItmAtPoint IsNot Nothing Then
                 If LastDropItm Is Nothing Then 'Checking if Items point is changing
                     LstViewOver.SelectedIndices.Clear() 'The drop target is the only selection
-                    PntMNodAtLoc.Selected = True
-                    LastDropItm = PntMNodAtLoc
+                    LstItmAtPoint.Selected = True
+                    LastDropItm = LstItmAtPoint
                 Else
                     ' DragOver fires again and again while the cursor moves. The selection is
                     ' reset only when the item under the cursor changes, not on every event.
                     If Not LastDropItm.Equals(LstViewOver.GetItemAt(clientPoint.X, clientPoint.Y)) Then
                         LstViewOver.SelectedIndices.Clear()
-                        PntMNodAtLoc.Selected = True
-                        LastDropItm = PntMNodAtLoc
+                        LstItmAtPoint.Selected = True
+                        LastDropItm = LstItmAtPoint
                     End If
                 End If
             Else 'Deselecting last drop target if point is nothing
@@ -303,17 +303,17 @@ Partial Public Class FrmFileBrowser
         Try
             ' The drop tree is shown as a 15 pixel strip as tall as ListView1 while the timer
             ' runs.
-            TrVDrop.Size = New Point(15, ListView1.Size.Height)
+            TrVDrop.Size = New Size(15, ListView1.Size.Height)
             TrVDrop.Visible = True
             TmrTrVDropExpand.Start()
 
-            Dim DrgAlPros As New ArrayList
-            DrgAlPros.AddRange(CType(sender, ListView).SelectedItems)
+            Dim ArrDragItms As New ArrayList
+            ArrDragItms.AddRange(CType(sender, ListView).SelectedItems)
 
             ' Items are dragged as an in-process ArrayList of ListViewItems, not as a file list.
             ' Only handlers that read that type can use them. DoDragDrop returns when the drag
             ' ends.
-            Me.DoDragDrop(DrgAlPros, DragDropEffects.Copy)
+            Me.DoDragDrop(ArrDragItms, DragDropEffects.Copy)
         Catch ex As Exception
             MsgBox(ex.Message + vbNewLine + vbNewLine + "Error: Listview Search Item Drag")
         End Try

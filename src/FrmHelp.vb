@@ -1,11 +1,10 @@
 Public Class FrmHelp
-  Private Sub Help_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+  Private Sub FrmHelp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     Try
       Me.RichTextBox1.Clear()
       Dim ms As New System.IO.MemoryStream()
-      Dim byteLst As New List(Of Byte)
-      byteLst.AddRange(System.Text.Encoding.Default.GetBytes(My.Resources.Help))
-      ms.Write(byteLst.ToArray, 0, byteLst.Count)
+      Dim byteArr() As Byte = System.Text.Encoding.Default.GetBytes(My.Resources.Help)
+      ms.Write(byteArr, 0, byteArr.Length)
       ' Rewind to the start, or LoadFile reads from the end of the written RTF.
       ms.Position = 0
       Me.RichTextBox1.LoadFile(ms, RichTextBoxStreamType.RichText)

@@ -39,7 +39,7 @@ Friend Class ListViewSorter
           intResult = String.Compare(CType(x, ListViewItem).SubItems(IntColumnNum).Text, CType(y, ListViewItem).SubItems(IntColumnNum).Text)
         ElseIf (Not CType(x, ListViewItem).ImageKey.Contains("0folder") AndAlso Not CType(y, ListViewItem).ImageKey.Contains("0folder")) Then
           ' File size is read from the Tag as "start~end", e.g. "100~350" gives 250.
-          intResult = Int(CType(CType(x, ListViewItem).Tag.ToString().Split(CChar("~"))(1), Double) - CType(CType(x, ListViewItem).Tag.ToString().Split(CChar("~"))(0), Double)).CompareTo(CType(CType(y, ListViewItem).Tag.ToString().Split(CChar("~"))(1), Double) - CType(CType(y, ListViewItem).Tag.ToString().Split(CChar("~"))(0), Double))
+          intResult = Int(CType(CType(x, ListViewItem).Tag.ToString().Split("~"c)(1), Double) - CType(CType(x, ListViewItem).Tag.ToString().Split("~"c)(0), Double)).CompareTo(CType(CType(y, ListViewItem).Tag.ToString().Split("~"c)(1), Double) - CType(CType(y, ListViewItem).Tag.ToString().Split("~"c)(0), Double))
         Else
           intResult = String.Compare(CType(x, ListViewItem).ImageKey, CType(y, ListViewItem).ImageKey)
         End If
