@@ -23,8 +23,6 @@ Partial Public Class FrmFileBrowser
     Friend WithEvents TrVDrop As System.Windows.Forms.TreeView
     Friend WithEvents TmrTrVDropExpand As System.Windows.Forms.Timer
 
-    Public Delegate Sub DelegOne() 'Declares a sub delegate
-
 #Region "Private Variables"
 
     Dim StrPasswrd As String
@@ -365,7 +363,7 @@ Partial Public Class FrmFileBrowser
 
     Private Sub TrVDrop_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TrVDrop.DragDrop
 
-        Dim TestObj As ListViewItem
+        Dim LstItmDragged As ListViewItem
         Try
             ' Nodes 0 and 1 are the fixed instruction and Refresh nodes, so only drive or folder
             ' nodes are accepted as a drop target.
@@ -381,14 +379,14 @@ Partial Public Class FrmFileBrowser
                         TreeView1.SelectedNode = e.Data.GetData(TreeView1.Nodes(0).GetType)
                     ElseIf CombBoxView.SelectedItem = "Search" Then
                         LstViewSearch.SelectedItems.Clear()
-                        For Each TestObj In e.Data.GetData(New ArrayList().GetType)
-                            TestObj.Selected = True
-                        Next TestObj
+                        For Each LstItmDragged In e.Data.GetData(New ArrayList().GetType)
+                            LstItmDragged.Selected = True
+                        Next LstItmDragged
                     Else
                         ListView1.SelectedItems.Clear()
-                        For Each TestObj In e.Data.GetData(New ArrayList().GetType)
-                            TestObj.Selected = True
-                        Next TestObj
+                        For Each LstItmDragged In e.Data.GetData(New ArrayList().GetType)
+                            LstItmDragged.Selected = True
+                        Next LstItmDragged
                     End If
                     SubThrExtr()
                 End If

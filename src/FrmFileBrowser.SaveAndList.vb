@@ -166,8 +166,8 @@ SkipToEnd:
                 BlnChanges = False
                 StrChangedLog &= StrChangesLog
                 StrChangesLog = ""
-                Invoke(New DelegOne(AddressOf SubRefresh))
-                Invoke(New DelegOne(AddressOf LoadChangesLog))
+                Invoke(New MethodInvoker(AddressOf SubRefresh))
+                Invoke(New MethodInvoker(AddressOf LoadChangesLog))
             End If
             BlnCancel = False
             FrmDProgrs.BoolAllowExit = True
