@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Runtime.InteropServices
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FrmFileBrowser
     Inherits System.Windows.Forms.Form
